@@ -121,7 +121,7 @@ Partial Friend NotInheritable Class DocumentStructureBuilder
     Private Shared Function GetMapOption(context As ExportContext, attributeName As String) As Boolean
         ' Only the exact value "1" turns an option on. A missing attribute or any other value
         ' counts as off.
-        Return context.CentralTopic(Namespace1).GetAttributeValue(attributeName) = "1"
+        Return context.CentralTopic(Modules.WordXAttributes.NamespaceUri).GetAttributeValue(attributeName) = "1"
     End Function
 
 End Class

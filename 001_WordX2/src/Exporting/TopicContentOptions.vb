@@ -77,11 +77,11 @@ Friend NotInheritable Class TopicContentOptions
     Private Shared Function GetTopicOption(ByVal topic As Topic, ByVal attributeName As String) As Boolean
         ' Only the exact text "1" counts as True. Any other value, including an empty one, gives
         ' False.
-        Return (topic.Attributes(WordXMindManagerAttributes.NamespaceURI).GetAttributeValue(attributeName) = "1")
+        Return (topic.Attributes(Modules.WordXAttributes.NamespaceUri).GetAttributeValue(attributeName) = "1")
     End Function
 
     Private Shared Function GetCalloutOption(topic As Topic) As Boolean
-        Dim includeCalloutsValue As String = topic.Attributes(WordXMindManagerAttributes.NamespaceURI).GetAttributeValue("attrCallOuts")
+        Dim includeCalloutsValue As String = topic.Attributes(Modules.WordXAttributes.NamespaceUri).GetAttributeValue("attrCallOuts")
 
         ' An empty "attrCallOuts" falls back to "attrCallOut". A non-empty value decides on its
         ' own, so "0" there gives False even when "attrCallOut" is "1".

@@ -31,7 +31,7 @@ Friend NotInheritable Class TopicExportOptions
 
         ' A topic without the WordX namespace keeps the defaults: export off, empty style names,
         ' indent 0 and HasWordXAttributes False.
-        If topic.HasAttributesNamespace(WordXMindManagerAttributes.NamespaceURI) = False Then
+        If topic.HasAttributesNamespace(Modules.WordXAttributes.NamespaceUri) = False Then
             Return options
         End If
 
@@ -57,7 +57,7 @@ Friend NotInheritable Class TopicExportOptions
     End Function
 
     Private Shared Function GetAttributeValue(topic As Topic, attributeName As String) As String
-        Return topic.Attributes(WordXMindManagerAttributes.NamespaceURI).GetAttributeValue(attributeName)
+        Return topic.Attributes(Modules.WordXAttributes.NamespaceUri).GetAttributeValue(attributeName)
     End Function
 
     Private Shared Function ParseIndent(value As String) As Integer

@@ -63,12 +63,12 @@ Public Class frmApplyStylesProgress
                 If Not applyStylesCentralTopic Is Nothing Then
                     ' An empty path falls back to the bundled default template.
                     If String.IsNullOrEmpty(s_TemplatePath) Then
-                        s_TemplatePath = Variables.ResourceDirectory + "WordX Templates\Normal (Word 2010).dotx"
+                        s_TemplatePath = Variables.ResourceDirectory + "WordX2 Templates\Normal (Word 2010).dotx"
                     End If
                     ' The name is stored as given, even when the path above was replaced by the
                     ' default.
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrWordTemplateName", s_TemplateName)
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrWordTemplatePath", s_TemplatePath)
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrWordTemplateName", s_TemplateName)
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrWordTemplatePath", s_TemplatePath)
 
                     ' The path is recorded before the catalog is loaded from it.
                     Variables.SCurrentWordTemplate = s_TemplatePath
@@ -79,39 +79,39 @@ Public Class frmApplyStylesProgress
 
                     ' Stored as LastWriteTime.ToString, so the text follows the current culture's
                     ' date format.
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrTemplateTimeStamp", wordTemplate.LastWriteTime.ToString)
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrStyleString", WordTemplateStyleCatalog.TopicStyleNames)
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrTableString", WordTemplateStyleCatalog.TableStyleNames)
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrTemplateTimeStamp", wordTemplate.LastWriteTime.ToString)
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrStyleString", WordTemplateStyleCatalog.TopicStyleNames)
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrTableString", WordTemplateStyleCatalog.TableStyleNames)
 
                     ' Map-level defaults: every option is off ("0") except attrWordExportValue,
                     ' which is "1".
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrTitlePage", "0")
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrTOC", "0")
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrMapImage", "0")
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrMapOveridesWordStyle", "0")
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrWordIndentValue", "0")
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrWordExportValue", "1")
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrTitlePage", "0")
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrTOC", "0")
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrMapImage", "0")
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrMapOveridesWordStyle", "0")
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrWordIndentValue", "0")
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrWordExportValue", "1")
 
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrTopicNotes", "0")
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrTaskInfo", "0")
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrRelationships", "0")
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrTopicImage", "0")
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrHyperlinks", "0")
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrSpreadSheets", "0")
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrCustomProperties", "0")
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrAttachments", "0")
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrColumnHeaders", "0")
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrRowHeaders", "0")
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrPageBreak", "0")
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrReviewComments", "0")
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrTopicNotes", "0")
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrTaskInfo", "0")
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrRelationships", "0")
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrTopicImage", "0")
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrHyperlinks", "0")
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrSpreadSheets", "0")
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrCustomProperties", "0")
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrAttachments", "0")
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrColumnHeaders", "0")
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrRowHeaders", "0")
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrPageBreak", "0")
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrReviewComments", "0")
 
 
                     ' These two texts come from the user's settings rather than fixed values.
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrHyperlinkText", currentSettings.HyperlinkText)
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrRelationshipText", currentSettings.RelationshipText)
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrHyperlinkText", currentSettings.HyperlinkText)
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrRelationshipText", currentSettings.RelationshipText)
 
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrStandardIcons", "0")
-                    applyStylesCentralTopic.Item("http://brimevia.co.uk/oWord/").SetAttributeValue("attrTaskIcons", "0")
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrStandardIcons", "0")
+                    applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrTaskIcons", "0")
 
                     Me.Label2.Text = "Styles retrieved..."
 
@@ -156,7 +156,7 @@ Public Class frmApplyStylesProgress
                             Me.Label2.Text = "Processing Topic: " + topicToInitialize.Text
 
                             ' Force the attributes to the current WordX template
-                            With topicToInitialize.Item("http://brimevia.co.uk/oWord/")
+                            With topicToInitialize.Item(WordXAttributes.NamespaceUri)
                                 ' The style name depends on the topic's level in the map.
                                 .SetAttributeValue("attrWordStyleName", WordTemplateStyleCatalog.GetTopicStyleName(topicToInitialize.Level))
                                 .SetAttributeValue("attrWordExportValue", "1")

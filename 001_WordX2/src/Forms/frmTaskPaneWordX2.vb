@@ -44,102 +44,102 @@ Partial Public Class frmTaskPaneWordX2
                     ' Apply the style
                     If M_Functions.f_TopicIsWordX(o_SelectedTopic) Then
                         ' Just set the style
-                        o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrWordStyleName", (cbo_SelectStyle.Text))
+                        o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrWordStyleName", (cbo_SelectStyle.Text))
                     Else
                         ' Add all the WordX attributes and icons here.
                         ' Setting a style is the main event, so let's go ahead and do it.
-                        o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrWordStyleName", (cbo_SelectStyle.Text))
+                        o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrWordStyleName", (cbo_SelectStyle.Text))
 
                         ' Set the export value like a template does, against the topic
-                        o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrWordExportValue", ("1"))
+                        o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrWordExportValue", ("1"))
 
                         ' Show WordX attributes in Map
-                        o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrShowInMap", ("1"))
+                        o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrShowInMap", ("1"))
 
                         ' Set Hyperlink & Relationship conventions
-                        o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrHyperlinkText", (WordX2.Configuration.WordXSettings.Current.HyperlinkText))
-                        o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrRelationshipText", (WordX2.Configuration.WordXSettings.Current.RelationshipText))
+                        o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrHyperlinkText", (WordX2.Configuration.WordXSettings.Current.HyperlinkText))
+                        o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrRelationshipText", (WordX2.Configuration.WordXSettings.Current.RelationshipText))
 
                         ' Set the WordX Export options according to the settings
                         If WordX2.Configuration.WordXSettings.Current.IncludeTaskInformationByDefault Then
                             ' All WordX flags are stored as the strings "1" and "0", not as
                             ' booleans, and sub_UpdateWordXIcons compares against these exact
                             ' strings.
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrTaskInfo", ("1"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrTaskInfo", ("1"))
                         Else
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrTaskInfo", ("0"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrTaskInfo", ("0"))
                         End If
                         If WordX2.Configuration.WordXSettings.Current.IncludeNotesByDefault Then
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrTopicNotes", ("1"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrTopicNotes", ("1"))
                         Else
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrTopicNotes", ("0"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrTopicNotes", ("0"))
                         End If
                         If WordX2.Configuration.WordXSettings.Current.IncludeCalloutsByDefault Then
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrCallOuts", ("1"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrCallOuts", ("1"))
                         Else
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrCallOuts", ("0"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrCallOuts", ("0"))
                         End If
                         If WordX2.Configuration.WordXSettings.Current.IncludeRelationshipsByDefault Then
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrRelationships", ("1"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrRelationships", ("1"))
                         Else
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrRelationships", ("0"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrRelationships", ("0"))
                         End If
                         If WordX2.Configuration.WordXSettings.Current.IncludeTopicImagesByDefault Then
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrTopicImage", ("1"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrTopicImage", ("1"))
                         Else
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrTopicImage", ("0"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrTopicImage", ("0"))
                         End If
                         If WordX2.Configuration.WordXSettings.Current.IncludeHyperlinksByDefault Then
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrHyperlinks", ("1"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrHyperlinks", ("1"))
                         Else
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrHyperlinks", ("0"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrHyperlinks", ("0"))
                         End If
                         If WordX2.Configuration.WordXSettings.Current.IncludeSpreadsheetsByDefault Then
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrSpreadSheets", ("1"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrSpreadSheets", ("1"))
                         Else
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrSpreadSheets", ("0"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrSpreadSheets", ("0"))
                         End If
                         If WordX2.Configuration.WordXSettings.Current.IncludeCustomPropertiesByDefault Then
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrCustomProperties", ("1"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrCustomProperties", ("1"))
                         Else
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrCustomProperties", ("0"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrCustomProperties", ("0"))
                         End If
                         If WordX2.Configuration.WordXSettings.Current.IncludeReviewCommentsByDefault Then
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrReviewComments", ("1"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrReviewComments", ("1"))
                         Else
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrReviewComments", ("0"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrReviewComments", ("0"))
                         End If
                         If WordX2.Configuration.WordXSettings.Current.IncludeAttachmentsByDefault Then
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrAttachments", ("1"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrAttachments", ("1"))
                         Else
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrAttachments", ("0"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrAttachments", ("0"))
                         End If
                         If WordX2.Configuration.WordXSettings.Current.IncludeColumnHeadersByDefault Then
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrColumnHeaders", ("1"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrColumnHeaders", ("1"))
                         Else
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrColumnHeaders", ("0"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrColumnHeaders", ("0"))
                         End If
                         If WordX2.Configuration.WordXSettings.Current.IncludeRowHeadersByDefault Then
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrRowHeaders", ("1"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrRowHeaders", ("1"))
                         Else
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrRowHeaders", ("0"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrRowHeaders", ("0"))
                         End If
                         If WordX2.Configuration.WordXSettings.Current.IncludeStandardIconsByDefault Then
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrStandardIcons", ("1"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrStandardIcons", ("1"))
                         Else
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrStandardIcons", ("0"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrStandardIcons", ("0"))
                         End If
                         If WordX2.Configuration.WordXSettings.Current.IncludeTaskIconsByDefault Then
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrTaskIcons", ("1"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrTaskIcons", ("1"))
                         Else
-                            o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrTaskIcons", ("0"))
+                            o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrTaskIcons", ("0"))
                         End If
 
                         ' Include all topics, and set page break to zero. 
                         ' Unassigned Topics will be inherited the include value of the Parent.
                         ' Page break needs to be set to Zero here, because the Word templates
                         ' infer that if it is 1, then try and set a page break! For topics other than the ones set here explicitly.
-                        o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrPageBreak", ("0"))
+                        o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrPageBreak", ("0"))
 
                         ' Set Icons here for the selected Topic
                         If WordX2.Configuration.WordXSettings.Current.ShowWordXIcons Then
@@ -158,7 +158,7 @@ Partial Public Class frmTaskPaneWordX2
                         Me.nud_Indent.Value = 0
                         ' Written explicitly because ValueChanged does not fire when the value was
                         ' already 0, and the new topic still needs an indent attribute.
-                        o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").SetAttributeValue("attrWordIndentValue", CStr(nud_Indent.Value))
+                        o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrWordIndentValue", CStr(nud_Indent.Value))
                     End If
                 Next
             End If
@@ -181,7 +181,7 @@ Partial Public Class frmTaskPaneWordX2
             Dim o_Selection As Mindjet.MindManager.Interop.Selection = o_Document.Selection
             If o_Selection IsNot Nothing Then
                 For Each o_SelectedTopic As Mindjet.MindManager.Interop.Topic In o_Selection
-                    o_SelectedTopic.Attributes(("http://brimevia.co.uk/oWord/")).SetAttributeValue("attrTableStyleName", CStr(cbo_SetTableStyle.Text))
+                    o_SelectedTopic.Attributes((WordXAttributes.NamespaceUri)).SetAttributeValue("attrTableStyleName", CStr(cbo_SetTableStyle.Text))
                 Next
             End If
         End If
@@ -197,7 +197,7 @@ Partial Public Class frmTaskPaneWordX2
             Dim o_Selection As Mindjet.MindManager.Interop.Selection = o_Document.Selection
             If o_Selection IsNot Nothing Then
                 For Each o_Topic As Mindjet.MindManager.Interop.Topic In o_Selection
-                    o_Topic.Attributes(("http://brimevia.co.uk/oWord/")).SetAttributeValue("attrWordIndentValue", CStr(nud_Indent.Value))
+                    o_Topic.Attributes((WordXAttributes.NamespaceUri)).SetAttributeValue("attrWordIndentValue", CStr(nud_Indent.Value))
                 Next
             End If
         End If
@@ -316,7 +316,7 @@ Partial Public Class frmTaskPaneWordX2
     Private Sub sub_UpdateWordXIcons(ByVal o_SelectedTopic As Mindjet.MindManager.Interop.Topic)
         ' Improved to set the icon based on the Export value has changed (see issue 1460)
         ' Sub depends on the current value set in the Selected Topic (not the value of the Option change)
-        If o_SelectedTopic.HasAttributesNamespace("http://brimevia.co.uk/oWord/") Then
+        If o_SelectedTopic.HasAttributesNamespace(WordXAttributes.NamespaceUri) Then
             ' Either way, always remove all three icons, to keep things clean
             If o_SelectedTopic.Icons.HasCustomIcon(Variables.SWordXMapMarkerRed) Then
                 o_SelectedTopic.Icons.RemoveCustomIcon(Variables.SWordXMapMarkerRed)
@@ -331,7 +331,7 @@ Partial Public Class frmTaskPaneWordX2
             ' Now re-add the icons dependent on whether they are shown or hidden.
             ' Lastly add the WordX icons if required
             If WordX2.Configuration.WordXSettings.Current.ShowWordXIcons Then
-                Select Case o_SelectedTopic.Attributes("http://brimevia.co.uk/oWord/").GetAttributeValue("attrWordExportValue")
+                Select Case o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).GetAttributeValue("attrWordExportValue")
                     Case "1" ' Topic is being Exported
                         o_SelectedTopic.Icons.AddCustomIcon(Variables.ImageDirectory & "W_Green_32.png", True)
                     Case "0" ' Style invalid, or Topics explicitly excluded from the export.
@@ -431,7 +431,7 @@ Partial Public Class frmTaskPaneWordX2
         ' Run first test
         If f_ValidateExport() Then
             ' If all our tests are good, run the export.
-            WordX2.Modules.Export.v()
+            WordX2.Modules.Export.WordX_EXPORT()
         Else
 
             M_Functions.ps_DisplayErrorMessage("The current export configuration includes " & i_invalidTopicCnt & " topic(s) with unsupported styles for the selected Word template." & vbCrLf & vbCrLf & _
@@ -450,7 +450,7 @@ Partial Public Class frmTaskPaneWordX2
         Dim o_Document As Mindjet.MindManager.Interop.Document = Connect.WordXMm.ActiveDocument
         ' The template path is stored on the central topic, so clearing that topic removes the
         ' map's template link.
-        Dim s_WordTemplate As String = o_Document.CentralTopic.Attributes(("http://brimevia.co.uk/oWord/")).GetAttributeValue("attrWordTemplatePath")
+        Dim s_WordTemplate As String = o_Document.CentralTopic.Attributes((WordXAttributes.NamespaceUri)).GetAttributeValue("attrWordTemplatePath")
         ' An empty or unset path also fails this test.
         If My.Computer.FileSystem.FileExists(s_WordTemplate) = False Then
 
@@ -462,7 +462,7 @@ Partial Public Class frmTaskPaneWordX2
 
         ' 2. Flag topics whose style is not in the selected template (can't check for existing styles using VBA - COM error)
         For Each o_Topic As Mindjet.MindManager.Interop.Topic In o_Document.Range(Mindjet.MindManager.Interop.MmRange.mmRangeAllTopics, True)
-            Dim s_WordStyle As String = o_Topic.Attributes(("http://brimevia.co.uk/oWord/")).GetAttributeValue("attrWordStyleName")
+            Dim s_WordStyle As String = o_Topic.Attributes((WordXAttributes.NamespaceUri)).GetAttributeValue("attrWordStyleName")
             ' Is there a style assigned?
             ' If yes, but its name is not in the dropdown list items, exclude the topic from the export and set the icon.
             If Not s_WordStyle.Length = 0 Then
@@ -474,7 +474,7 @@ Partial Public Class frmTaskPaneWordX2
                     i_invalidTopicCnt = i_invalidTopicCnt + 1
                     ' Setting the export value to "0" takes the topic out of the export. The value
                     ' stays "0" after the style is corrected, until it is set again.
-                    o_Topic.Attributes(("http://brimevia.co.uk/oWord/")).SetAttributeValue("attrWordExportValue", ("0"))
+                    o_Topic.Attributes((WordXAttributes.NamespaceUri)).SetAttributeValue("attrWordExportValue", ("0"))
                     ' The red marker is added even when WordX icons are switched off.
                     o_Topic.Icons.AddCustomIcon(Variables.ImageDirectory & "W_Red_32.png", True)
 
@@ -531,7 +531,7 @@ Partial Public Class frmTaskPaneWordX2
                 ' Add all the Topics matching the current Style to the Selection.
                 For Each o_Topic As Mindjet.MindManager.Interop.Topic In o_Document.Range(Mindjet.MindManager.Interop.MmRange.mmRangeAllTopics, False)
                     ' Just add the ones that match!
-                    If o_Topic.Attributes("http://brimevia.co.uk/oWord/").GetAttributeValue("attrWordStyleName") = cbo_SelectStyle.Text Then
+                    If o_Topic.Attributes(WordXAttributes.NamespaceUri).GetAttributeValue("attrWordStyleName") = cbo_SelectStyle.Text Then
                         ' If this throws, the loop stops and any later matching topics are not
                         ' added.
                         o_Document.Selection.Add(o_Topic)
@@ -554,7 +554,7 @@ Partial Public Class frmTaskPaneWordX2
                 ' Add all the Topics matching the current Style to the Selection.
                 For Each o_Topic As Mindjet.MindManager.Interop.Topic In o_Document.Range(Mindjet.MindManager.Interop.MmRange.mmRangeAllTopics, False)
                     ' Just add the ones that match!
-                    If o_Topic.Attributes("http://brimevia.co.uk/oWord/").GetAttributeValue("attrTableStyleName") = cbo_SetTableStyle.Text Then
+                    If o_Topic.Attributes(WordXAttributes.NamespaceUri).GetAttributeValue("attrTableStyleName") = cbo_SetTableStyle.Text Then
                         o_Document.Selection.Add(o_Topic)
                     End If
                 Next
@@ -574,11 +574,11 @@ Partial Public Class frmTaskPaneWordX2
         Dim o_Selection As Mindjet.MindManager.Interop.Selection = Connect.WordXMm.ActiveDocument.Selection
         If o_Selection IsNot Nothing Then
             For Each o_Topic As Mindjet.MindManager.Interop.Topic In o_Selection
-                If o_Topic.HasAttributesNamespace("http://brimevia.co.uk/oWord/") Then
+                If o_Topic.HasAttributesNamespace(WordXAttributes.NamespaceUri) Then
                     ' The ConfirmDelete technique does not work in MM6,
                     ' so the attributes are removed with DeleteAll instead.
                     ' Delete all the WordX Attributes
-                    o_Topic.Attributes(("http://brimevia.co.uk/oWord/")).DeleteAll()
+                    o_Topic.Attributes((WordXAttributes.NamespaceUri)).DeleteAll()
                     ' Now delete all the WordX Icons (v6 workaround)
                     If o_Topic.Icons.HasCustomIcon(Variables.SWordXMapMarkerRed) Then
                         ' Only the first marker found is removed, checking red, then orange, then
@@ -635,7 +635,7 @@ Partial Public Class frmTaskPaneWordX2
                 For Each o_Topic In o_Document.Range(Mindjet.MindManager.Interop.MmRange.mmRangeAllTopics, False)
 
                     ' Delete all the WordX Attributes
-                    o_Topic.Attributes(("http://brimevia.co.uk/oWord/")).DeleteAll()
+                    o_Topic.Attributes((WordXAttributes.NamespaceUri)).DeleteAll()
 
                     ' Now delete all the WordX Icons (v6 workaround)
                     If o_Topic.Icons.HasCustomIcon(Variables.SWordXMapMarkerRed) Then

@@ -43,7 +43,7 @@ Partial Module Export
             If Connect.WordXMm IsNot Nothing Then doc = Connect.WordXMm.ActiveDocument
             If doc IsNot Nothing Then cTopic = doc.CentralTopic
             If cTopic IsNot Nothing Then
-                templatePath = cTopic("http://brimevia.co.uk/oWord/").GetAttributeValue("attrWordTemplatePath")
+                templatePath = cTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrWordTemplatePath")
             End If
             _context.MindManagerDocument = doc
             _context.CentralTopic = cTopic

@@ -14,9 +14,9 @@ Module M_Functions
     Public Function f_MapIsWordX(ByVal o_ActiveMap As Document) As Boolean
 
         'Checks root topic to see if it contains attribute
-        If o_ActiveMap.CentralTopic.HasAttributesNamespace("http://brimevia.co.uk/oWord/") Then
+        If o_ActiveMap.CentralTopic.HasAttributesNamespace(WordXAttributes.NamespaceUri) Then
             'Remembers template file name
-            Variables.SCurrentWordTemplate = Connect.WordXMm.ActiveDocument.CentralTopic.AttributesNamespace("http://brimevia.co.uk/oWord/") _
+            Variables.SCurrentWordTemplate = Connect.WordXMm.ActiveDocument.CentralTopic.AttributesNamespace(WordXAttributes.NamespaceUri) _
                                                      .GetAttributeValue("attrWordTemplatePath")
             Return True
         Else
@@ -30,7 +30,7 @@ Module M_Functions
     Public Function f_TopicIsWordX(ByVal o_SelectedTopic As Topic) As Boolean
 
         'Checks for attributes in selected topic
-        If o_SelectedTopic.HasAttributesNamespace("http://brimevia.co.uk/oWord/") Then
+        If o_SelectedTopic.HasAttributesNamespace(WordXAttributes.NamespaceUri) Then
             Return True
         End If
         Return False

@@ -17,7 +17,7 @@ Namespace Modules
         ''' the cache is rewritten.
         ''' </summary>
         Sub s_RefreshStyleComboBoxes()
-            Dim sTemplateTimeStampFile As String = Connect.WordXMm.ActiveDocument.CentralTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrTemplateTimeStamp")
+            Dim sTemplateTimeStampFile As String = Connect.WordXMm.ActiveDocument.CentralTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrTemplateTimeStamp")
             ' FileInfo does not throw for a missing file. LastWriteTime then returns a fixed
             ' placeholder time, which never matches a stamp written below, because a stamp is only
             ' saved after the file was found and loaded.
@@ -27,8 +27,8 @@ Namespace Modules
             ' current culture, so a change in the machine's date format also forces a reload, even
             ' when the file is unchanged.
             If sTemplateTimeStampFile = oSystemTemplateFileInfo.LastWriteTime.ToString Then
-                Dim sStyleString As String = Connect.WordXMm.ActiveDocument.CentralTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrStyleString")
-                Dim sTableString As String = Connect.WordXMm.ActiveDocument.CentralTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrTableString")
+                Dim sStyleString As String = Connect.WordXMm.ActiveDocument.CentralTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrStyleString")
+                Dim sTableString As String = Connect.WordXMm.ActiveDocument.CentralTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrTableString")
                 PopulateStyleComboBoxes(sStyleString, sTableString)
                 FrmTaskPaneWordX2.nud_Indent.Value = CDec(0)
                 FrmTaskPaneWordX2.cbo_SelectStyle.Text = "Set Topic Style"
@@ -53,9 +53,9 @@ Namespace Modules
                         ' The stamp is written only after Load and the combo refill succeed. A
                         ' failing load leaves the previous stamp in place, so the next call tries
                         ' the template again.
-                        Connect.WordXMm.ActiveDocument.CentralTopic("http://olympic-limited.co.uk/oWord/").SetAttributeValue("attrTemplateTimeStamp", oSystemTemplateFileInfo.LastWriteTime.ToString)
-                        Connect.WordXMm.ActiveDocument.CentralTopic("http://olympic-limited.co.uk/oWord/").SetAttributeValue("attrStyleString", oCatalog.TopicStyleNames)
-                        Connect.WordXMm.ActiveDocument.CentralTopic("http://olympic-limited.co.uk/oWord/").SetAttributeValue("attrTableString", oCatalog.TableStyleNames)
+                        Connect.WordXMm.ActiveDocument.CentralTopic(WordXAttributes.NamespaceUri).SetAttributeValue("attrTemplateTimeStamp", oSystemTemplateFileInfo.LastWriteTime.ToString)
+                        Connect.WordXMm.ActiveDocument.CentralTopic(WordXAttributes.NamespaceUri).SetAttributeValue("attrStyleString", oCatalog.TopicStyleNames)
+                        Connect.WordXMm.ActiveDocument.CentralTopic(WordXAttributes.NamespaceUri).SetAttributeValue("attrTableString", oCatalog.TableStyleNames)
 
                         FrmTaskPaneWordX2.cbo_SelectStyle.Text = "Set Topic Style"
                         FrmTaskPaneWordX2.cbo_SetTableStyle.Text = "Set Table Style"
@@ -116,9 +116,9 @@ Namespace Modules
                         FrmTaskPaneWordX2.cbo_SelectStyle.Enabled = True
                         ' The style text is shown as stored. Unlike the table style below, an
                         ' empty value leaves the combo blank rather than showing the prompt text.
-                        FrmTaskPaneWordX2.cbo_SelectStyle.Text = o_Document.Selection.PrimaryTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrWordStyleName")
+                        FrmTaskPaneWordX2.cbo_SelectStyle.Text = o_Document.Selection.PrimaryTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrWordStyleName")
                         FrmTaskPaneWordX2.cbo_SetTableStyle.Enabled = True
-                        FrmTaskPaneWordX2.cbo_SetTableStyle.Text = o_Document.Selection.PrimaryTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrTableStyleName")
+                        FrmTaskPaneWordX2.cbo_SetTableStyle.Text = o_Document.Selection.PrimaryTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrTableStyleName")
                         If FrmTaskPaneWordX2.cbo_SetTableStyle.Text.Length < 1 Then
                             FrmTaskPaneWordX2.cbo_SetTableStyle.Text = "Set Table Style"
                         End If
@@ -129,54 +129,54 @@ Namespace Modules
                         ' throws InvalidCastException, and a number outside the control's Minimum
                         ' and Maximum throws ArgumentOutOfRangeException. Either way the Finally
                         ' still restores SynchronisingTree.
-                        FrmTaskPaneWordX2.nud_Indent.Value = CDec(o_Document.Selection.PrimaryTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrWordIndentValue"))
+                        FrmTaskPaneWordX2.nud_Indent.Value = CDec(o_Document.Selection.PrimaryTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrWordIndentValue"))
                         FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(0).Enabled = True
                         ' Map-level options live on the central topic, not the selected topic.
                         ' Only the exact text "1" checks a node; empty or any other value unchecks
                         ' it. Nodes(0) children 0 to 4 follow title page, table of contents, map
                         ' image, style override and floating topic appendix.
-                        If o_Document.CentralTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrTitlePage") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(0).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(0).CheckState = Windows.Forms.CheckState.Unchecked
+                        If o_Document.CentralTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrTitlePage") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(0).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(0).CheckState = Windows.Forms.CheckState.Unchecked
                         FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(1).Enabled = True
-                        If o_Document.CentralTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrTOC") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(1).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(1).CheckState = Windows.Forms.CheckState.Unchecked
+                        If o_Document.CentralTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrTOC") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(1).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(1).CheckState = Windows.Forms.CheckState.Unchecked
                         FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(2).Enabled = True
-                        If o_Document.CentralTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrMapImage") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(2).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(2).CheckState = Windows.Forms.CheckState.Unchecked
+                        If o_Document.CentralTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrMapImage") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(2).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(2).CheckState = Windows.Forms.CheckState.Unchecked
                         FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(3).Enabled = True
-                        If o_Document.CentralTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrMapOveridesWordStyle") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(3).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(3).CheckState = Windows.Forms.CheckState.Unchecked
+                        If o_Document.CentralTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrMapOveridesWordStyle") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(3).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(3).CheckState = Windows.Forms.CheckState.Unchecked
                         FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(4).Enabled = True
-                        If o_Document.CentralTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrMapFloatingTopicAppendix") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(4).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(4).CheckState = Windows.Forms.CheckState.Unchecked
+                        If o_Document.CentralTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrMapFloatingTopicAppendix") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(4).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(4).CheckState = Windows.Forms.CheckState.Unchecked
                         FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(0).Enabled = True
                         ' Topic-level options come from the primary topic. Nodes(1) children 0 to
                         ' 15 must stay in the order of the attributes read here.
-                        If o_Document.Selection.PrimaryTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrWordExportValue") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(0).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(0).CheckState = Windows.Forms.CheckState.Unchecked
+                        If o_Document.Selection.PrimaryTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrWordExportValue") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(0).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(0).CheckState = Windows.Forms.CheckState.Unchecked
                         FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(1).Enabled = True
-                        If o_Document.Selection.PrimaryTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrPageBreak") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(1).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(1).CheckState = Windows.Forms.CheckState.Unchecked
+                        If o_Document.Selection.PrimaryTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrPageBreak") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(1).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(1).CheckState = Windows.Forms.CheckState.Unchecked
                         FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(2).Enabled = True
-                        If o_Document.Selection.PrimaryTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrTopicNotes") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(2).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(2).CheckState = Windows.Forms.CheckState.Unchecked
+                        If o_Document.Selection.PrimaryTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrTopicNotes") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(2).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(2).CheckState = Windows.Forms.CheckState.Unchecked
                         FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(3).Enabled = True
-                        If o_Document.Selection.PrimaryTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrTaskInfo") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(3).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(3).CheckState = Windows.Forms.CheckState.Unchecked
+                        If o_Document.Selection.PrimaryTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrTaskInfo") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(3).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(3).CheckState = Windows.Forms.CheckState.Unchecked
                         FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(4).Enabled = True
-                        If o_Document.Selection.PrimaryTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrTopicImage") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(4).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(4).CheckState = Windows.Forms.CheckState.Unchecked
+                        If o_Document.Selection.PrimaryTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrTopicImage") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(4).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(4).CheckState = Windows.Forms.CheckState.Unchecked
                         FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(5).Enabled = True
-                        If o_Document.Selection.PrimaryTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrHyperlinks") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(5).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(5).CheckState = Windows.Forms.CheckState.Unchecked
+                        If o_Document.Selection.PrimaryTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrHyperlinks") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(5).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(5).CheckState = Windows.Forms.CheckState.Unchecked
                         FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(6).Enabled = True
-                        If o_Document.Selection.PrimaryTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrAttachments") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(6).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(6).CheckState = Windows.Forms.CheckState.Unchecked
+                        If o_Document.Selection.PrimaryTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrAttachments") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(6).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(6).CheckState = Windows.Forms.CheckState.Unchecked
                         FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(7).Enabled = True
-                        If o_Document.Selection.PrimaryTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrRelationships") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(7).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(7).CheckState = Windows.Forms.CheckState.Unchecked
+                        If o_Document.Selection.PrimaryTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrRelationships") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(7).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(7).CheckState = Windows.Forms.CheckState.Unchecked
                         FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(8).Enabled = True
-                        If o_Document.Selection.PrimaryTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrCustomProperties") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(8).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(8).CheckState = Windows.Forms.CheckState.Unchecked
+                        If o_Document.Selection.PrimaryTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrCustomProperties") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(8).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(8).CheckState = Windows.Forms.CheckState.Unchecked
                         FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(9).Enabled = True
-                        If o_Document.Selection.PrimaryTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrSpreadSheets") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(9).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(9).CheckState = Windows.Forms.CheckState.Unchecked
+                        If o_Document.Selection.PrimaryTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrSpreadSheets") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(9).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(9).CheckState = Windows.Forms.CheckState.Unchecked
                         FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(10).Enabled = True
-                        If o_Document.Selection.PrimaryTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrRowHeaders") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(10).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(10).CheckState = Windows.Forms.CheckState.Unchecked
+                        If o_Document.Selection.PrimaryTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrRowHeaders") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(10).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(10).CheckState = Windows.Forms.CheckState.Unchecked
                         FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(11).Enabled = True
-                        If o_Document.Selection.PrimaryTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrColumnHeaders") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(11).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(11).CheckState = Windows.Forms.CheckState.Unchecked
+                        If o_Document.Selection.PrimaryTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrColumnHeaders") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(11).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(11).CheckState = Windows.Forms.CheckState.Unchecked
                         ' The callouts option is offered only for a non-central topic that has at
                         ' least one callout. Otherwise the node is disabled and shown unchecked,
                         ' but the stored attrCallOuts value is left as it is.
                         If o_Document.Selection.PrimaryTopic.IsCentralTopic = False Then
                             If o_Document.Selection.PrimaryTopic.AllCalloutTopics.Count > 0 Then
                                 FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(12).Enabled = True
-                                If o_Document.Selection.PrimaryTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrCallOuts") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(12).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(12).CheckState = Windows.Forms.CheckState.Unchecked
+                                If o_Document.Selection.PrimaryTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrCallOuts") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(12).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(12).CheckState = Windows.Forms.CheckState.Unchecked
                             Else
                                 FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(12).Enabled = False
                                 FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(12).CheckState = Windows.Forms.CheckState.Unchecked
@@ -186,11 +186,11 @@ Namespace Modules
                             FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(12).CheckState = Windows.Forms.CheckState.Unchecked
                         End If
                         FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(13).Enabled = True
-                        If o_Document.Selection.PrimaryTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrReviewComments") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(13).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(13).CheckState = Windows.Forms.CheckState.Unchecked
+                        If o_Document.Selection.PrimaryTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrReviewComments") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(13).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(13).CheckState = Windows.Forms.CheckState.Unchecked
                         FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(14).Enabled = True
-                        If o_Document.Selection.PrimaryTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrStandardIcons") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(14).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(14).CheckState = Windows.Forms.CheckState.Unchecked
+                        If o_Document.Selection.PrimaryTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrStandardIcons") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(14).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(14).CheckState = Windows.Forms.CheckState.Unchecked
                         FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(15).Enabled = True
-                        If o_Document.Selection.PrimaryTopic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrTaskIcons") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(15).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(15).CheckState = Windows.Forms.CheckState.Unchecked
+                        If o_Document.Selection.PrimaryTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrTaskIcons") = "1" Then FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(15).CheckState = Windows.Forms.CheckState.Checked Else FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(15).CheckState = Windows.Forms.CheckState.Unchecked
                         sub_UpdateTreeviewDefaults()
                         FrmTaskPaneWordX2.btn_Export.Enabled = True
                         FrmTaskPaneWordX2.btn_Templates.Enabled = True
@@ -413,8 +413,8 @@ Namespace Modules
                 If o_Topic.Icons.HasCustomIcon(SWordXMapMarkerRed) Then o_Topic.Icons.RemoveCustomIcon(SWordXMapMarkerRed)
                 If o_Topic.Icons.HasCustomIcon(SWordXMapMarkerOrange) Then o_Topic.Icons.RemoveCustomIcon(SWordXMapMarkerOrange)
                 If o_Topic.Icons.HasCustomIcon(SWordXMapMarkerGreen) Then o_Topic.Icons.RemoveCustomIcon(SWordXMapMarkerGreen)
-                If o_Topic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrWordExportValue") = "1" Then
-                    Dim TopicStyle As String = o_Topic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrWordStyleName")
+                If o_Topic(WordXAttributes.NamespaceUri).GetAttributeValue("attrWordExportValue") = "1" Then
+                    Dim TopicStyle As String = o_Topic(WordXAttributes.NamespaceUri).GetAttributeValue("attrWordStyleName")
                     If TopicStyle.Length > 0 Then
                         If Not FrmTaskPaneWordX2.cbo_SelectStyle.Items.Contains(TopicStyle) Then
                             If WordXSettings.Current.ShowWordXIcons Then o_Topic.Icons.AddCustomIcon(ImageDirectory & "W_Red_32.png", True)
@@ -423,29 +423,29 @@ Namespace Modules
                             ' "Heading 9" missing from the list turns red and becomes "0". Once
                             ' the template supplies that style, the next pass shows orange, not
                             ' green, until export is switched back on.
-                            o_Topic("http://olympic-limited.co.uk/oWord/").SetAttributeValue("attrWordExportValue", "0")
+                            o_Topic(WordXAttributes.NamespaceUri).SetAttributeValue("attrWordExportValue", "0")
                         Else
                             If WordXSettings.Current.ShowWordXIcons Then o_Topic.Icons.AddCustomIcon(ImageDirectory & "W_Green_32.png", True)
                         End If
                     Else
                         If WordXSettings.Current.ShowWordXIcons Then o_Topic.Icons.AddCustomIcon(ImageDirectory & "W_Red_32.png", True)
-                        o_Topic("http://olympic-limited.co.uk/oWord/").SetAttributeValue("attrWordExportValue", "0")
+                        o_Topic(WordXAttributes.NamespaceUri).SetAttributeValue("attrWordExportValue", "0")
                     End If
                 Else
                     ' Only an explicit "0" reaches this branch. A topic never marked for export
                     ' keeps no marker.
-                    If o_Topic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrWordExportValue") = "0" Then
-                        Dim TopicStyle As String = o_Topic("http://olympic-limited.co.uk/oWord/").GetAttributeValue("attrWordStyleName")
+                    If o_Topic(WordXAttributes.NamespaceUri).GetAttributeValue("attrWordExportValue") = "0" Then
+                        Dim TopicStyle As String = o_Topic(WordXAttributes.NamespaceUri).GetAttributeValue("attrWordStyleName")
                         If TopicStyle.Length > 0 Then
                             If Not FrmTaskPaneWordX2.cbo_SelectStyle.Items.Contains(TopicStyle) Then
                                 If WordXSettings.Current.ShowWordXIcons Then o_Topic.Icons.AddCustomIcon(ImageDirectory & "W_Red_32.png", True)
-                                o_Topic("http://olympic-limited.co.uk/oWord/").SetAttributeValue("attrWordExportValue", "0")
+                                o_Topic(WordXAttributes.NamespaceUri).SetAttributeValue("attrWordExportValue", "0")
                             Else
                                 If WordXSettings.Current.ShowWordXIcons Then o_Topic.Icons.AddCustomIcon(ImageDirectory & "W_Orange_32.png", True)
                             End If
                         Else
                             If WordXSettings.Current.ShowWordXIcons Then o_Topic.Icons.AddCustomIcon(ImageDirectory & "W_Red_32.png", True)
-                            o_Topic("http://olympic-limited.co.uk/oWord/").SetAttributeValue("attrWordExportValue", "0")
+                            o_Topic(WordXAttributes.NamespaceUri).SetAttributeValue("attrWordExportValue", "0")
                         End If
                     End If
                 End If

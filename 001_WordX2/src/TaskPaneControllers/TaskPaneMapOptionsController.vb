@@ -35,7 +35,7 @@ Friend NotInheritable Class TaskPaneMapOptionsController
             attributeValue = "1"
         End If
 
-        document.CentralTopic("http://olympic-limited.co.uk/oWord/").
+        document.CentralTopic(Modules.WordXAttributes.NamespaceUri).
             SetAttributeValue(attributeName, attributeValue)
 
         Return True

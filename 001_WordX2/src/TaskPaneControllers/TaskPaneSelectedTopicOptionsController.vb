@@ -61,8 +61,8 @@ Friend NotInheritable Class TaskPaneSelectedTopicOptionsController
         ' stored.
         For Each selectedTopic As Topic In selection
             If selectedTopic.HasAttributesNamespace(
-                "http://olympic-limited.co.uk/oWord/") Then
-                selectedTopic("http://olympic-limited.co.uk/oWord/").
+                Modules.WordXAttributes.NamespaceUri) Then
+                selectedTopic(Modules.WordXAttributes.NamespaceUri).
                     SetAttributeValue(attributeName, attributeValue)
             End If
         Next
