@@ -93,9 +93,10 @@ Module MCheckForUpdates
 
         ' Does internet exist...?
         Dim b_HasInternet As Boolean = True
-        Dim cs_URLToVersionTxtFile As String = "https://www.addin-vendor.example/addin_updates/WX2." + Version() + ".txt"
+        Dim cs_UpdateSite As String = M_Registry_Functions.GetRegistryKeyStringSetting("wx2UpdateSite")
+        Dim cs_URLToVersionTxtFile As String = cs_UpdateSite + "/addin_updates/WX2." + Version() + ".txt"
         ' If the site itself does not answer, this counts as no update rather than an error.
-        If UrlIsValid("https://www.addin-vendor.example") = b_HasInternet Then
+        If UrlIsValid(cs_UpdateSite) = b_HasInternet Then
             ' A reachable version file named after this version means no update; a missing one
             ' means an update exists.
             If UrlIsValid(cs_URLToVersionTxtFile) Then

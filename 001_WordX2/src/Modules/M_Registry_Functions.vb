@@ -211,6 +211,9 @@ Module M_Registry_Functions
                 ' CDate.
                 wx2Key.SetValue("DateLastUpdateChecked", "01/01/2001 00:00:00", RegistryValueKind.String)
             End If
+            If wx2Key.GetValue("wx2UpdateSite") Is Nothing Then
+                wx2Key.SetValue("wx2UpdateSite", "https://www.addin-vendor.example", RegistryValueKind.String)
+            End If
             '        CALL OUTS
             If wx2Key.GetValue("wx2CallOutText") Is Nothing Then
                 wx2Key.SetValue("wx2CallOutText", "Call Out:", RegistryValueKind.String)
@@ -348,11 +351,11 @@ Module M_Registry_Functions
             If wx2Key.GetValue("StyleTopicSelect") Is Nothing Then
                 ' Stored as the string "0", not a DWord. The Boolean and numeric readers still
                 ' read it as 0 because they convert through CInt.
-                wx2Key.SetValue("StyleTopicSelect", CInt(0), RegistryValueKind.String)
+                wx2Key.SetValue("StyleTopicSelect", "0", RegistryValueKind.String)
             End If
 
             If wx2Key.GetValue("wx2AttachmentsD") Is Nothing Then
-                wx2Key.SetValue("wx2AttachmentsD", CInt(0), RegistryValueKind.String)
+                wx2Key.SetValue("wx2AttachmentsD", "0", RegistryValueKind.String)
             End If
             If wx2Key.GetValue("wx2CallOutD") Is Nothing Then
                 wx2Key.SetValue("wx2CallOutD", CInt(0), RegistryValueKind.DWord)
