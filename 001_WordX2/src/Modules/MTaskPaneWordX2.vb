@@ -44,7 +44,7 @@ Module MTaskPaneWordX2
         TpWordX2.Visible = False
         TpWordX2.TabVisible = False
         ' After this release TpWordX2 must not be used again.
-        Marshal.ReleaseComObject(TpWordX2)
+        If Marshal.IsComObject(TpWordX2) Then Marshal.ReleaseComObject(TpWordX2)
 
     End Sub
 

@@ -184,22 +184,22 @@ Module WordXRibbonMenu
 
         ' Each wrapper is released and its field cleared, so the add-in holds none of the host's
         ' ribbon objects after unload.
-        Runtime.InteropServices.Marshal.ReleaseComObject(CmdWordX2)
+        If Runtime.InteropServices.Marshal.IsComObject(CmdWordX2) Then Runtime.InteropServices.Marshal.ReleaseComObject(CmdWordX2)
         CmdWordX2 = Nothing
 
-        Runtime.InteropServices.Marshal.ReleaseComObject(CmdWebsite)
+        If Runtime.InteropServices.Marshal.IsComObject(CmdWebsite) Then Runtime.InteropServices.Marshal.ReleaseComObject(CmdWebsite)
         CmdWebsite = Nothing
 
-        Runtime.InteropServices.Marshal.ReleaseComObject(CmdUpdates)
+        If Runtime.InteropServices.Marshal.IsComObject(CmdUpdates) Then Runtime.InteropServices.Marshal.ReleaseComObject(CmdUpdates)
         CmdUpdates = Nothing
 
-        Runtime.InteropServices.Marshal.ReleaseComObject(CmdGuide)
+        If Runtime.InteropServices.Marshal.IsComObject(CmdGuide) Then Runtime.InteropServices.Marshal.ReleaseComObject(CmdGuide)
         CmdGuide = Nothing
 
-        Runtime.InteropServices.Marshal.ReleaseComObject(CtrlWordX)
+        If Runtime.InteropServices.Marshal.IsComObject(CtrlWordX) Then Runtime.InteropServices.Marshal.ReleaseComObject(CtrlWordX)
         CtrlWordX = Nothing
 
-        Runtime.InteropServices.Marshal.ReleaseComObject(_wXSupportRibbonGroup)
+        If Runtime.InteropServices.Marshal.IsComObject(_wXSupportRibbonGroup) Then Runtime.InteropServices.Marshal.ReleaseComObject(_wXSupportRibbonGroup)
         _wXSupportRibbonGroup = Nothing
 
         ' Forces a collection so that COM wrappers no longer referenced are freed now rather than
