@@ -116,7 +116,15 @@ Friend NotInheritable Class ExportPreflightValidator
         Try
             ' Only the COM registration is checked, and Word is not started. With throwOnError
             ' False, a missing ProgID returns Nothing.
-            Dim wordApplicationType As Type = Type.GetTypeFromProgID("Word.Application", False)
+            Dim wordApplicationType As Type
+            Try
+                wordApplicationType = Type.GetTypeFromProgID("Word.Application", False)
+            Catch ex As NotImplementedException
+                ' Runtimes without COM activation look for a loaded class with that ProgId, as
+                ' CreateObject does there.
+                wordApplicationType = AppDomain.CurrentDomain.GetAssemblies().Where(Function(a) Not a.IsDynamic).SelectMany(Function(a) a.GetExportedTypes()).FirstOrDefault(
+                    Function(t) t.GetCustomAttributes(GetType(Runtime.InteropServices.ProgIdAttribute), False).Cast(Of Runtime.InteropServices.ProgIdAttribute)().Any(Function(p) p.Value = "Word.Application"))
+            End Try
             If wordApplicationType Is Nothing Then
                 errors.Add("Microsoft Word is not installed or is not registered correctly.")
             End If
