@@ -19,7 +19,7 @@ Public Class UpdateCheckTests
         M_Registry_Functions.InitiateRegistrySettings()
         Dim port = FreePort()
         _site = "http://127.0.0.1:" & port
-        Dim folder = Path.Combine(RepositoryRoot(), "stubs", "update-site")
+        Dim folder = Path.Combine(AddInHost.Root, "stubs", "update-site")
         _server = Process.Start(New ProcessStartInfo("python3", "-m http.server " & port & " --bind 127.0.0.1 --directory """ & folder & """") With {
             .UseShellExecute = False, .RedirectStandardError = True, .RedirectStandardOutput = True})
         AddHandler _server.ErrorDataReceived, Sub(s, e) If e.Data IsNot Nothing AndAlso e.Data.Contains("HTTP/") Then SyncLock _requests : _requests.Add(e.Data) : End SyncLock
@@ -28,6 +28,8 @@ Public Class UpdateCheckTests
             If MCheckForUpdates.UrlIsValid(_site) Then Exit For
             Thread.Sleep(100)
         Next
+        ' The log line of the probe that answered arrives on its own thread.
+        SpinWait.SpinUntil(Function() _requests.Count > 0, 5000)
         _requests.Clear()
     End Sub
 
@@ -35,14 +37,6 @@ Public Class UpdateCheckTests
         _server.Kill()
         _server.WaitForExit()
     End Sub
-
-    Friend Shared Function RepositoryRoot() As String
-        Dim folder = Path.GetDirectoryName(GetType(UpdateCheckTests).Assembly.Location)
-        Do Until File.Exists(Path.Combine(folder, "WordX.sln"))
-            folder = Path.GetDirectoryName(folder)
-        Loop
-        Return folder
-    End Function
 
     Private Shared Function FreePort() As Integer
         Dim listener As New TcpListener(IPAddress.Loopback, 0)

@@ -10,6 +10,7 @@ using System.Linq;
 using System.Threading;
 
 [assembly: System.Runtime.CompilerServices.InternalsVisibleTo("MindManager")]
+[assembly: System.Runtime.CompilerServices.InternalsVisibleTo("WordX2.Tests")]
 
 namespace Mindjet.MindManager.Interop
 {
