@@ -2,6 +2,9 @@ Imports System.Reflection
 Imports Mindjet.MindManager.Interop
 Imports WordX2.Modules
 
+' The add-in keeps its state in modules (the host, the task pane), so tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Test helper: the host stand-in with copies of its maps open, and the add-in set up behind the
 ''' licence check by the same steps that Connect.OnConnection runs after it. The add-in's folders
