@@ -86,7 +86,7 @@ class HostWindow : Form
     // As an installed MindManager has it, so that a setup program finds this exe.
     void RegisterTypeLib()
     {
-        string path = TypeLib + "\\" + Major.ToString("X") + @".0\0\win32";
+        string path = TypeLib + "\\" + Major.ToString("X") + @".0\0\win64";
         try
         {
             using (var key = Registry.LocalMachine.OpenSubKey(path)) if (key != null) return;
