@@ -73,10 +73,13 @@ namespace Mindjet.MindManager.Interop
         {
             var listeners = Events.All.Where(e => e.Wants(flag, time, source)).ToList();
             if (listeners.Count == 0) return;
+            SendOrPostCallback raise = _ =>
+            {
+                foreach (var e in listeners)
+                    try { e.Raise(flag, time, source); } catch (Exception ex) { Console.Error.WriteLine(ex); }
+            };
             // Calls from another thread run on the host's thread, as COM would marshal them.
-            if (ui != null && Thread.CurrentThread.ManagedThreadId != uiThread) { ui.Send(_ => Fire(flag, time, source), null); return; }
-            foreach (var e in listeners)
-                try { e.Raise(flag, time, source); } catch (Exception ex) { Console.Error.WriteLine(ex); }
+            if (ui != null && Thread.CurrentThread.ManagedThreadId != uiThread) ui.Send(raise, null); else raise(null);
         }
     }
 
