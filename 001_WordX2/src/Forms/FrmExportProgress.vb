@@ -1,44 +1,33 @@
 Namespace Forms
     ''' <summary>
-    ''' Shows which topic the export is writing. The export module keeps one instance and shows it
-    ''' again for every export, so it is hidden, never closed, at the end.
+    ''' Shows which topic the export is writing, on the style refresh's progress form. The export
+    ''' module keeps one instance and shows it again for every export, so it is hidden, never
+    ''' closed, at the end.
     ''' </summary>
     Public Class FrmExportProgress
-        Inherits Form
+        Inherits FrmStyleRefresh
 
-        Private ReadOnly _lblTopic As New Label
-        Private ReadOnly _pbProgress As New ProgressBar
+        Private _iTotal As Integer
+        Private _iDone As Integer
 
         Public Sub New()
             Text = "WordX 4 - Export to Word"
-            FormBorderStyle = FormBorderStyle.FixedDialog
-            ControlBox = False
-            ShowInTaskbar = False
-            StartPosition = FormStartPosition.CenterScreen
-            ClientSize = New Size(400, 76)
-            _lblTopic.SetBounds(12, 12, 376, 20)
-            _pbProgress.SetBounds(12, 40, 376, 22)
-            Controls.AddRange(New Control() {_lblTopic, _pbProgress})
         End Sub
 
         Public Sub BeginExport(total As Integer)
-            _pbProgress.Maximum = Math.Max(total, 1)
-            _pbProgress.Value = 0
-            _lblTopic.Text = "Exporting " & total & " topics to Word"
+            _iTotal = Math.Max(total, 1)
+            _iDone = 0
             Show()
-            Refresh()
+            UpdateProgress(0, "Exporting " & total & " topics to Word")
         End Sub
 
         Public Sub ReportTopic(text As String)
-            If _pbProgress.Value < _pbProgress.Maximum Then _pbProgress.Value += 1
-            _lblTopic.Text = text
-            Refresh()
+            _iDone = Math.Min(_iDone + 1, _iTotal)
+            UpdateProgress(100 * _iDone \ _iTotal, text)
         End Sub
 
         Public Sub CompleteExport(path As String)
-            _pbProgress.Value = _pbProgress.Maximum
-            _lblTopic.Text = "Saved to " & path
-            Refresh()
+            UpdateProgress(100, "Saved to " & path)
             Hide()
         End Sub
 
