@@ -72,7 +72,7 @@ namespace Microsoft.Office.Interop.Word
         internal Story Owner;
         internal readonly List<object> Items = new List<object>();
         internal string StyleId;
-        internal float? Indent;
+        internal float? Indent, Before, After;
         internal int? Align;
         internal XElement SectPr;
         internal Fmt Mark = new Fmt();
@@ -80,7 +80,7 @@ namespace Microsoft.Office.Interop.Word
         internal Paragraph(Document doc) { Doc = doc; }
 
         /// <summary>A new empty paragraph with this one's paragraph and mark formatting, as when Word inserts a paragraph mark.</summary>
-        internal Paragraph CloneFormat() => new Paragraph(Doc) { StyleId = StyleId, Indent = Indent, Align = Align, Mark = Mark.Clone() };
+        internal Paragraph CloneFormat() => new Paragraph(Doc) { StyleId = StyleId, Indent = Indent, Before = Before, After = After, Align = Align, Mark = Mark.Clone() };
 
         internal string PlainText => string.Concat(Items.OfType<TextRun>().Select(r => r.Text));
 

@@ -372,6 +372,8 @@ namespace Microsoft.Office.Interop.Word
             {
                 var e = new XElement(W + "pPr",
                     styleId != null ? El("pStyle", styleId) : null,
+                    p?.Before != null || p?.After != null ? new XElement(W + "spacing", p.Before != null ? new XAttribute(W + "before", Twips(p.Before.Value)) : null,
+                        p.After != null ? new XAttribute(W + "after", Twips(p.After.Value)) : null) : null,
                     p?.Indent != null ? new XElement(W + "ind", new XAttribute(W + "left", Twips(p.Indent.Value))) : null,
                     p?.Align >= 0 && p.Align < Justification.Length ? El("jc", Justification[p.Align.Value]) : null,
                     p != null ? RPr(p.Mark) : null);

@@ -380,6 +380,10 @@ namespace Microsoft.Office.Interop.Word
         {
             set { foreach (var p in r.Paras()) p.Align = (int)value; }
         }
+
+        /// <summary>Space before and after the paragraphs, in points.</summary>
+        public float SpaceBefore { set { foreach (var p in r.Paras()) p.Before = value; } }
+        public float SpaceAfter { set { foreach (var p in r.Paras()) p.After = value; } }
     }
 
     public class Find

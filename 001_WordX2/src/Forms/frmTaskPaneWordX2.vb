@@ -425,14 +425,14 @@ Partial Public Class frmTaskPaneWordX2
 
     ''' <summary>
     ''' Export runs only when f_ValidateExport returns True; otherwise the invalid-topic count it
-    ''' left behind is reported.
+    ''' left behind is reported, unless it stopped at the missing template with its own message.
     ''' </summary>
     Private Sub btn_Export_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Export.Click
         ' Run first test
         If f_ValidateExport() Then
             ' If all our tests are good, run the export.
             WordX2.Modules.Export.WordX_EXPORT()
-        Else
+        ElseIf i_invalidTopicCnt > 0 Then
 
             M_Functions.ps_DisplayErrorMessage("The current export configuration includes " & i_invalidTopicCnt & " topic(s) with unsupported styles for the selected Word template." & vbCrLf & vbCrLf & _
                                                          "These topics have been identified with a RED WordX icon.")

@@ -630,8 +630,8 @@ Partial Module Export
     End Sub
 
     ''' <summary>
-    ''' Fills the ByRef outputs used later by Evaluate_Task_Export. Image paths point to the Temp
-    ''' folder, unlike the Images folder used for the icon table.
+    ''' Fills the ByRef outputs used later by Evaluate_Task_Export. Image paths point to the Images
+    ''' folder that the icon table also reads.
     ''' </summary>
     Public Sub Evaluate_task_information( _
         ByRef topic As Mindjet.MindManager.Interop.Topic, _
@@ -659,31 +659,31 @@ Partial Module Export
         Select Case tPriority
             Case Mindjet.MindManager.Interop.MmTaskPriority.mmTaskPriority1
                 wPriority = "1"
-                iPriorityImagePath = Variables.ResourceDirectory + "Temp\P1.png"
+                iPriorityImagePath = Variables.ResourceDirectory + "Images\P1.png"
             Case Mindjet.MindManager.Interop.MmTaskPriority.mmTaskPriority2
                 wPriority = "2"
-                iPriorityImagePath = Variables.ResourceDirectory + "Temp\P2.png"
+                iPriorityImagePath = Variables.ResourceDirectory + "Images\P2.png"
             Case Mindjet.MindManager.Interop.MmTaskPriority.mmTaskPriority3
                 wPriority = "3"
-                iPriorityImagePath = Variables.ResourceDirectory + "Temp\P3.png"
+                iPriorityImagePath = Variables.ResourceDirectory + "Images\P3.png"
             Case Mindjet.MindManager.Interop.MmTaskPriority.mmTaskPriority4
                 wPriority = "4"
-                iPriorityImagePath = Variables.ResourceDirectory + "Temp\P4.png"
+                iPriorityImagePath = Variables.ResourceDirectory + "Images\P4.png"
             Case Mindjet.MindManager.Interop.MmTaskPriority.mmTaskPriority5
                 wPriority = "5"
-                iPriorityImagePath = Variables.ResourceDirectory + "Temp\P5.png"
+                iPriorityImagePath = Variables.ResourceDirectory + "Images\P5.png"
             Case Mindjet.MindManager.Interop.MmTaskPriority.mmTaskPriority6
                 wPriority = "6"
-                iPriorityImagePath = Variables.ResourceDirectory + "Temp\P6.png"
+                iPriorityImagePath = Variables.ResourceDirectory + "Images\P6.png"
             Case Mindjet.MindManager.Interop.MmTaskPriority.mmTaskPriority7
                 wPriority = "7"
-                iPriorityImagePath = Variables.ResourceDirectory + "Temp\P7.png"
+                iPriorityImagePath = Variables.ResourceDirectory + "Images\P7.png"
             Case Mindjet.MindManager.Interop.MmTaskPriority.mmTaskPriority8
                 wPriority = "8"
-                iPriorityImagePath = Variables.ResourceDirectory + "Temp\P8.png"
+                iPriorityImagePath = Variables.ResourceDirectory + "Images\P8.png"
             Case Mindjet.MindManager.Interop.MmTaskPriority.mmTaskPriority9
                 wPriority = "9"
-                iPriorityImagePath = Variables.ResourceDirectory + "Temp\P9.png"
+                iPriorityImagePath = Variables.ResourceDirectory + "Images\P9.png"
 
             ' No priority leaves iPriorityImagePath as it was passed in.
             Case Mindjet.MindManager.Interop.MmTaskPriority.mmTaskPriorityNone
@@ -694,23 +694,23 @@ Partial Module Export
         tComplete = topic.Task.Complete
         ' A negative completion leaves itCompleteImagePath as it was passed in.
         If tComplete = 0 Then
-            itCompleteImagePath = Variables.ResourceDirectory + "Temp\x0.png"
+            itCompleteImagePath = Variables.ResourceDirectory + "Images\x0.png"
         ElseIf tComplete > 0 And tComplete <= 10 Then
-            itCompleteImagePath = Variables.ResourceDirectory + "Temp\10.png"
+            itCompleteImagePath = Variables.ResourceDirectory + "Images\10.png"
         ElseIf tComplete > 10 And tComplete <= 25 Then
-            itCompleteImagePath = Variables.ResourceDirectory + "Temp\25.png"
+            itCompleteImagePath = Variables.ResourceDirectory + "Images\25.png"
         ElseIf tComplete > 25 And tComplete <= 35 Then
-            itCompleteImagePath = Variables.ResourceDirectory + "Temp\35.png"
+            itCompleteImagePath = Variables.ResourceDirectory + "Images\35.png"
         ElseIf tComplete > 35 And tComplete <= 50 Then
-            itCompleteImagePath = Variables.ResourceDirectory + "Temp\50.png"
+            itCompleteImagePath = Variables.ResourceDirectory + "Images\50.png"
         ElseIf tComplete > 50 And tComplete <= 65 Then
-            itCompleteImagePath = Variables.ResourceDirectory + "Temp\65.png"
+            itCompleteImagePath = Variables.ResourceDirectory + "Images\65.png"
         ElseIf tComplete > 65 And tComplete <= 75 Then
-            itCompleteImagePath = Variables.ResourceDirectory + "Temp\75.png"
+            itCompleteImagePath = Variables.ResourceDirectory + "Images\75.png"
         ElseIf tComplete > 75 And tComplete <= 90 Then
-            itCompleteImagePath = Variables.ResourceDirectory + "Temp\90.png"
+            itCompleteImagePath = Variables.ResourceDirectory + "Images\90.png"
         ElseIf tComplete = 100 Then
-            itCompleteImagePath = Variables.ResourceDirectory + "Temp\100.png"
+            itCompleteImagePath = Variables.ResourceDirectory + "Images\100.png"
         End If
 
         sDate = topic.Task.StartDate
