@@ -60,10 +60,11 @@ Friend NotInheritable Class AddInHost
 
     ''' <summary>
     ''' Answers every modal dialog (message boxes included) that opens while the returned object
-    ''' lives, with the given result, and records each dialog's caption and message text.
+    ''' lives, with the given result, and records each dialog's caption and message text. A file
+    ''' dialog (under Mono a form owned by its FileDialog) is answered by saving or opening fileName.
     ''' </summary>
-    Friend Shared Function AnswerDialogs(answer As DialogResult) As DialogAnswerer
-        Return New DialogAnswerer(answer)
+    Friend Shared Function AnswerDialogs(answer As DialogResult, Optional fileName As String = Nothing) As DialogAnswerer
+        Return New DialogAnswerer(answer) With {.FileName = fileName}
     End Function
 
     Friend NotInheritable Class DialogAnswerer
@@ -72,6 +73,7 @@ Friend NotInheritable Class AddInHost
         Friend ReadOnly Seen As New List(Of String)
         Private ReadOnly _timer As New System.Windows.Forms.Timer With {.Interval = 100}
         Private ReadOnly _answer As DialogResult
+        Friend FileName As String
 
         Friend Sub New(answer As DialogResult)
             _answer = answer
@@ -83,7 +85,15 @@ Friend NotInheritable Class AddInHost
             For Each dialog In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.Visible).ToList()
                 Dim messageField = dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                 Seen.Add(dialog.Text & ": " & If(messageField Is Nothing, "", CStr(messageField.GetValue(dialog))))
-                dialog.DialogResult = _answer
+                Dim owner = dialog.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(dialog)
+                If FileName IsNot Nothing AndAlso TypeOf owner Is FileDialog Then
+                    ' As the user does: the name typed into the dialog's name box, then its Save/Open button.
+                    Dim part = Function(name As String) CType(GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner), System.Windows.Forms.Control)
+                    part("fileNameComboBox").Text = FileName
+                    CType(part("openSaveButton"), System.Windows.Forms.Button).PerformClick()
+                Else
+                    dialog.DialogResult = _answer
+                End If
             Next
         End Sub
 
