@@ -26,6 +26,9 @@ Friend NotInheritable Class AddInHost
         Variables.ResourceDirectory = Folder & "/"
         Variables.AppPath = Folder & "/"
         M_Registry_Functions.InitiateRegistrySettings()
+        ' As in the host, whose window thread runs a message loop: calls from other threads reach
+        ' the add-in on this thread while it pumps messages.
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         App = New Application(0, "26")
         Connect.WordXMm = App
     End Sub

@@ -17,17 +17,48 @@ Friend Module PaneDriver
         End Get
     End Property
 
-    ''' <summary>Runs handle once on each modal dialog that opens while the result lives.</summary>
+    ''' <summary>
+    ''' Runs handle once on each modal dialog that opens while the result lives. A failure in
+    ''' handle cancels that dialog and is thrown again when the result is disposed.
+    ''' </summary>
     Friend Function OnDialogs(handle As Action(Of Form)) As IDisposable
-        Dim seen As New HashSet(Of Form)
-        Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   For Each dialog In WinApp.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.Visible AndAlso seen.Add(f)).ToList()
-                                       handle(dialog)
-                                   Next
-                               End Sub
-        timer.Start()
-        Return timer
+        Return New DialogDriver(handle)
+    End Function
+
+    Private NotInheritable Class DialogDriver
+        Implements IDisposable
+
+        Private ReadOnly _timer As New System.Windows.Forms.Timer With {.Interval = 100}
+        Private ReadOnly _seen As New HashSet(Of Form)
+        Private _failure As Exception
+
+        Friend Sub New(handle As Action(Of Form))
+            AddHandler _timer.Tick, Sub()
+                                        For Each dialog In WinApp.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.Visible AndAlso _seen.Add(f)).ToList()
+                                            ' Later, so that the timer also sees the dialogs this one opens.
+                                            dialog.BeginInvoke(New Action(Sub() Run(handle, dialog)))
+                                        Next
+                                    End Sub
+            _timer.Start()
+        End Sub
+
+        Private Sub Run(handle As Action(Of Form), dialog As Form)
+            Try
+                handle(dialog)
+            Catch ex As Exception
+                If _failure Is Nothing Then _failure = ex
+                dialog.DialogResult = DialogResult.Cancel
+            End Try
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _timer.Dispose()
+            If _failure IsNot Nothing Then Throw New InvalidOperationException("A dialog's handler failed.", _failure)
+        End Sub
+    End Class
+
+    Friend Function Flatten(control As System.Windows.Forms.Control) As IEnumerable(Of System.Windows.Forms.Control)
+        Return {control}.Concat(control.Controls.Cast(Of System.Windows.Forms.Control)().SelectMany(AddressOf Flatten))
     End Function
 
     Friend Sub WaitFor(condition As Func(Of Boolean))
@@ -42,20 +73,28 @@ Friend Module PaneDriver
     ''' <summary>The host shows the pane; the add-in is set up behind the licence check.</summary>
     Friend Sub ShowPane(host As AddInHost)
         host.ConnectBehindLicence()
+        ' As when the pane is made at start (one pane serves every test here).
+        Configuration.WordXSettings.Current.ShowWordXIcons = True
         Pane.Show()
     End Sub
 
     ''' <summary>
     ''' Opens a copy of example.mmap and makes it a WordX map the user's way: Templates, Apply with
-    ''' the selected (first) template, then Close on the progress form once it is done.
+    ''' the selected (first) template and default styles, then Close on the progress form once it is done.
     ''' </summary>
     Friend Function OpenWordXMap(host As AddInHost) As Document
         Dim doc = host.Open("example.mmap")
-        Using OnDialogs(Sub(f) CType(f, frmTemplates).btn_Apply.PerformClick())
+        Using OnDialogs(Sub(f)
+                            Dim templates = CType(f, frmTemplates)
+                            templates.cbx_wx2UseDefaultWordStyles.Checked = True
+                            templates.btn_Apply.PerformClick()
+                        End Sub)
             Pane.btn_Templates.PerformClick()
         End Using
         Dim progress = WinApp.OpenForms.OfType(Of frmApplyStylesProgress)().Single()
-        WaitFor(Function() progress.btn_CloseApply.Enabled)
+        ' Close is enabled before the worker selects the central topic and refreshes the lists.
+        WaitFor(Function() Not progress.BackgroundWorker1.IsBusy)
+        Assert.True(progress.btn_CloseApply.Enabled)
         progress.btn_CloseApply.PerformClick()
         Return doc
     End Function

@@ -5,6 +5,8 @@ Imports WordX2.Modules.M_Registry_Functions
 Namespace Forms
 Public Class frmTemplates
     Sub New()
+        ' Read first: the designer's Checked = True raises CheckedChanged, which stores True.
+        Dim bUseDefaultWordStyles As Boolean = GetRegistryKeyBooleanSetting("wx2UseDefaultWordStyles")
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.
@@ -16,9 +18,9 @@ Public Class frmTemplates
             TreeView1.SelectedNode = sn_SelectedNode
             ' Changing CheckState here raises CheckedChanged, which writes the same value back to
             ' the registry.
-            If GetRegistryKeyBooleanSetting("wx2UseDefaultWordStyles") = True Then
+            If bUseDefaultWordStyles = True Then
                 Me.cbx_wx2UseDefaultWordStyles.CheckState = CheckState.Checked
-            ElseIf GetRegistryKeyBooleanSetting("wx2UseDefaultWordStyles") = False Then
+            ElseIf bUseDefaultWordStyles = False Then
                 Me.cbx_wx2UseDefaultWordStyles.CheckState = CheckState.Unchecked
             End If
         Catch ex As Exception
@@ -139,7 +141,7 @@ Public Class frmTemplates
                 Try
                     ' If the user cancels the overwrite prompt, DoNothing means no exception is
                     ' raised and the tree is still refreshed.
-                    My.Computer.FileSystem.CopyFile( _
+                    Microsoft.VisualBasic.FileIO.FileSystem.CopyFile( _
                       sInsertFile, _
                       slocation & sFile, _
                       Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, _

@@ -7,8 +7,12 @@ Module M_Registry_Functions
     ''' settings belong to each Windows user.
     ''' </summary>
     Friend Wx2RegistrySettingsKey As String = "Software\Olympic\WordX2\Settings"
+    ' Mono's registry is not safe for use from two threads at once (the apply-styles worker and
+    ' the update check read settings while the window thread does), so every access takes this lock.
+    Private ReadOnly RegistryLock As New Object
 
     Public Sub SetDateOfLastUpdate(ByVal dTodaysDate As Date)
+        SyncLock RegistryLock
         Try
             Dim wx2Key As RegistryKey
 
@@ -27,6 +31,7 @@ Module M_Registry_Functions
             ' whether the value was saved.
             MsgBox(ex.Message)
         End Try
+        End SyncLock
     End Sub
 
     Public Function F_GetDateLastUpdateChecked() As Date
@@ -34,6 +39,7 @@ Module M_Registry_Functions
         ' Also returned when the settings key does not exist yet.
         dDate = Date.UtcNow
 
+        SyncLock RegistryLock
         Try
             Dim wx2Key As RegistryKey
             ' OpenSubKey opens read-only and returns Nothing when the key does not exist. It does
@@ -50,6 +56,7 @@ Module M_Registry_Functions
             ' Any read or parse failure gives the current UTC time, the same as a missing value.
             dDate = Date.UtcNow
         End Try
+        End SyncLock
 
         Return dDate
     End Function
@@ -72,6 +79,7 @@ Module M_Registry_Functions
                 iValue = 1
         End Select
 
+        SyncLock RegistryLock
         Try
             '       CreateSubkey creates the key if it does not already exist.
             wx2Key = Registry.CurrentUser.CreateSubKey(Wx2RegistrySettingsKey)
@@ -83,12 +91,14 @@ Module M_Registry_Functions
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
+        End SyncLock
     End Sub
 
     Public Function GetRegistryKeyBooleanSetting(ByVal sRegistryKeyName As String) As Boolean
         '       Assume the user does not want the form to show.
         Dim bValue As Boolean = False
 
+        SyncLock RegistryLock
         Try
             Dim wx2Key As RegistryKey
             Dim iKeyValue As Integer
@@ -113,10 +123,12 @@ Module M_Registry_Functions
         Catch ex As Exception
             bValue = False
         End Try
+        End SyncLock
         Return bValue
     End Function
 
     Public Sub SetRegistryKeyStringSetting(ByVal sRegistryKeyName As String, ByVal sValue As String)
+        SyncLock RegistryLock
         Try
             Dim wx2Key As RegistryKey
 
@@ -130,12 +142,14 @@ Module M_Registry_Functions
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
+        End SyncLock
     End Sub
 
     Public Function GetRegistryKeyStringSetting(ByVal sRegistryKeyName As String) As String
         ' This fallback is returned when the key is absent or the read throws.
         Dim sValue As String = "More information:"
 
+        SyncLock RegistryLock
         Try
             Dim wx2Key As RegistryKey
 
@@ -151,11 +165,13 @@ Module M_Registry_Functions
         Catch ex As Exception
             sValue = "More information:"
         End Try
+        End SyncLock
         Return sValue
     End Function
 
     Public Sub SetRegistryKeyNumericSetting(ByVal sRegistryKeyName As String, ByVal sValue As Integer)
 
+        SyncLock RegistryLock
         Try
             Dim wx2Key As RegistryKey
 
@@ -170,12 +186,14 @@ Module M_Registry_Functions
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
+        End SyncLock
     End Sub
 
     Public Function GetRegistryKeyNumericSetting(ByVal sRegistryKeyName As String) As Integer
         ' Fallback used when the key is absent or the stored value cannot convert to Integer.
         Dim iValue As Integer = 10
 
+        SyncLock RegistryLock
         Try
             Dim wx2Key As RegistryKey
 
@@ -190,6 +208,7 @@ Module M_Registry_Functions
         Catch ex As Exception
             iValue = 10
         End Try
+        End SyncLock
         Return iValue
     End Function
 
