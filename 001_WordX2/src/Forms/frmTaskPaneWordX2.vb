@@ -44,11 +44,11 @@ Partial Public Class frmTaskPaneWordX2
                     ' Apply the style
                     If M_Functions.f_TopicIsWordX(o_SelectedTopic) Then
                         ' Just set the style
-                        o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrWordStyleName", (cbo_SelectStyle.Text))
+                        o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrWordStyleName", CStr(cbo_SelectStyle.SelectedItem))
                     Else
                         ' Add all the WordX attributes and icons here.
                         ' Setting a style is the main event, so let's go ahead and do it.
-                        o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrWordStyleName", (cbo_SelectStyle.Text))
+                        o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrWordStyleName", CStr(cbo_SelectStyle.SelectedItem))
 
                         ' Set the export value like a template does, against the topic
                         o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrWordExportValue", ("1"))
@@ -181,7 +181,7 @@ Partial Public Class frmTaskPaneWordX2
             Dim o_Selection As Mindjet.MindManager.Interop.Selection = o_Document.Selection
             If o_Selection IsNot Nothing Then
                 For Each o_SelectedTopic As Mindjet.MindManager.Interop.Topic In o_Selection
-                    o_SelectedTopic.Attributes((WordXAttributes.NamespaceUri)).SetAttributeValue("attrTableStyleName", CStr(cbo_SetTableStyle.Text))
+                    o_SelectedTopic.Attributes((WordXAttributes.NamespaceUri)).SetAttributeValue("attrTableStyleName", CStr(cbo_SetTableStyle.SelectedItem))
                 Next
             End If
         End If
