@@ -153,6 +153,10 @@ Public Class PaneTests
             File.Copy(Path.Combine(AddInHost.Root, "001_WordX2", "src", "WordX User Guide.mmap"), Variables.AppPath & "WordX User Guide.mmap")
             Dim shell = Assert.Throws(Of ComponentModel.Win32Exception)(Sub() WordXRibbonMenu.CmdGuide.RaiseClick())
             Assert.Equal(5, shell.NativeErrorCode)
+            ' Addresses too go to the shell, which has no browser here.
+            For Each command In {WordXRibbonMenu.CmdUpdates, WordXRibbonMenu.CmdWebsite}
+                Assert.Equal(2, Assert.Throws(Of ComponentModel.Win32Exception)(Sub() command.RaiseClick()).NativeErrorCode)
+            Next
         End Using
     End Sub
 
