@@ -13,15 +13,8 @@ Partial Friend NotInheritable Class DocumentStructureBuilder
             Return
         End If
 
-        ' As for the contents page: paragraph 1 takes the title, paragraph 2 the map image, and the
-        ' old first paragraph moves to index 3 behind a page break.
-        Dim firstParagraph As Word.Range = context.WordDocument.Paragraphs(1).Range
-        firstParagraph.InsertParagraphBefore()
-        firstParagraph.InsertParagraphBefore()
-
-        Dim bodyStart As Word.Range = context.WordDocument.Paragraphs(3).Range
-        bodyStart.Collapse(Word.WdCollapseDirection.wdCollapseStart)
-        bodyStart.InsertBreak(Word.WdBreakType.wdPageBreak)
+        ' Paragraph 1 takes the title, paragraph 2 the map image.
+        InsertFrontPage(context)
 
         If includeTitle Then
             Dim titleRange As Word.Range = context.WordDocument.Paragraphs(1).Range
@@ -33,6 +26,20 @@ Partial Friend NotInheritable Class DocumentStructureBuilder
         End If
 
         AddMapImage(context)
+    End Sub
+
+    ''' <summary>
+    ''' Two empty paragraphs and a page break in front of the document: paragraphs 1 and 2 make
+    ''' the new first page, and the old first paragraph moves to index 3, on the next page.
+    ''' </summary>
+    Private Shared Sub InsertFrontPage(context As ExportContext)
+        Dim firstParagraph As Word.Range = context.WordDocument.Paragraphs(1).Range
+        firstParagraph.InsertParagraphBefore()
+        firstParagraph.InsertParagraphBefore()
+
+        Dim bodyStart As Word.Range = context.WordDocument.Paragraphs(3).Range
+        bodyStart.Collapse(Word.WdCollapseDirection.wdCollapseStart)
+        bodyStart.InsertBreak(Word.WdBreakType.wdPageBreak)
     End Sub
 
     ''' <summary>

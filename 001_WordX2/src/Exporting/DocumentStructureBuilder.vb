@@ -31,17 +31,9 @@ Partial Friend NotInheritable Class DocumentStructureBuilder
             Return
         End If
 
-        ' Two empty paragraphs go in front: paragraph 1 becomes the heading, paragraph 2 holds the
-        ' contents field, and the old first paragraph moves to index 3.
-        Dim firstParagraph As Word.Range = context.WordDocument.Paragraphs(1).Range
-        firstParagraph.InsertParagraphBefore()
-        firstParagraph.InsertParagraphBefore()
-
-        Dim tocInsertionPoint As Word.Range = context.WordDocument.Paragraphs(3).Range
-        tocInsertionPoint.Collapse(Word.WdCollapseDirection.wdCollapseStart)
-        ' The break before the old first paragraph starts the body on a new page after the
-        ' contents.
-        tocInsertionPoint.InsertBreak(Word.WdBreakType.wdPageBreak)
+        ' Paragraph 1 becomes the heading, paragraph 2 holds the contents field, and the body starts
+        ' on a new page after the contents.
+        InsertFrontPage(context)
 
         Dim heading As Word.Paragraph = context.WordDocument.Paragraphs(1)
         Dim tocParagraph As Word.Range = context.WordDocument.Paragraphs(2).Range
