@@ -69,13 +69,20 @@ Public Class TemplatesTests
             Assert.Contains("Table Grid,", Attr(central, "attrTableString"))
             Assert.False(Find(doc, "Goals").HasAttributesNamespace(Ns))
 
-            ' The box is shown as left; with default styles on, each main and subtopic gets the
-            ' heading style of its level (callouts, floating and summary topics keep theirs).
+            ' The box is shown as left; the template picked is the one applied, not the first in
+            ' the list; with default styles on, each main and subtopic gets the heading style of
+            ' its level (callouts, floating and summary topics keep theirs).
+            File.Copy(report, Path.Combine(folder, "Report.dotx"))
+            Dim picked As String = Nothing
             ApplyThroughDialog(Sub(t)
                                    seen.Add(t.cbx_wx2UseDefaultWordStyles.Checked.ToString())
                                    t.cbx_wx2UseDefaultWordStyles.Checked = True
+                                   t.TreeView1.SelectedNode = t.TreeView1.Nodes(1)
+                                   picked = t.TreeView1.Nodes(1).Text
                                End Sub)
             Assert.Equal("False", seen.Last())
+            Assert.Equal({picked, Variables.ResourceDirectory & "WordX2 Templates\" & picked},
+                         {"attrWordTemplateName", "attrWordTemplatePath"}.Select(Function(a) Attr(central, a)))
             Assert.Equal({"Title", "Heading 1", "Heading 2", "", "Heading 3", "", "", "Heading 1"},
                          {"Project Plan", "Goals", "Reduce costs", "Review quarterly", "First review in April", "Cheaper and bigger", "Open questions", "Who signs off?"}.Select(Function(n) Attr(Find(doc, n), "attrWordStyleName")))
             Assert.True(Find(doc, "Reduce costs").Icons.HasCustomIcon(Variables.SWordXMapMarkerGreen))

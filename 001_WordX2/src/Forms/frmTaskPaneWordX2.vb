@@ -386,10 +386,10 @@ Partial Public Class frmTaskPaneWordX2
         ' Show dialog as calling Form must be parented!
         If THE_FORM.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             'Build Required template filepath            
-            Variables.s_TemplateName = THE_FORM.TreeView1.SelectedNode.Text
+            Variables.s_TemplateName = THE_FORM.sn_SelectedNode.Text
             ' The template name comes from the node text and its file path from the node Tag, so
             ' OK requires a selected node whose Tag is set.
-            Variables.s_TemplatePath = THE_FORM.TreeView1.SelectedNode.Tag.ToString
+            Variables.s_TemplatePath = THE_FORM.sn_SelectedNode.Tag.ToString
 
             ' A form shown with ShowDialog is not disposed when it closes, so it is disposed here
             ' explicitly.

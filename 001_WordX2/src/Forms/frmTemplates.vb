@@ -75,10 +75,12 @@ Public Class frmTemplates
         End Try
     End Sub
 
-    Dim sn_SelectedNode As TreeNode
+    ' The node picked last: once the dialog has closed, Mono moves TreeView1.SelectedNode to the first node.
+    Friend sn_SelectedNode As TreeNode
 
     Private Sub TreeView1_AfterSelect(sender As Object, e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterSelect
         Try
+            sn_SelectedNode = e.Node
 
             ' Apply is only ever enabled here, never disabled.
             If Not Connect.WordXMm.ActiveDocument Is Nothing Then
