@@ -207,6 +207,29 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub AnExportThatFailsMidwayHidesItsProgressForm()
+        Using host As New AddInHost
+            PaneDriver.ShowPane(host)
+            Dim doc = MakeWordXMap(host.Open("example.mmap"))
+            PaneDriver.Find(doc, "Goals").SelectOnly()
+            ' Word cannot save at the end: once the export has started, the chosen file is a folder.
+            Dim output = Path.Combine(host.Folder, "out.docx")
+            Dim progress = CType(GetType(Export).GetField("FrmExport", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), FrmExportProgress)
+            Dim block As EventHandler = Sub() If progress.Visible AndAlso File.Exists(output) Then File.Delete(output) : Directory.CreateDirectory(output)
+            AddHandler progress.VisibleChanged, block
+            Try
+                Using answers = AddInHost.AnswerDialogs(DialogResult.OK, output)
+                    PaneDriver.Pane.btn_Export.PerformClick()
+                    Assert.StartsWith("WordX2: Word could not save " & output, answers.Seen.Last())
+                End Using
+            Finally
+                RemoveHandler progress.VisibleChanged, block
+            End Try
+            Assert.False(progress.Visible)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ExportStopsForAStyleTheTemplateLacksAndForAMapWithoutTemplate()
         Using host As New AddInHost
             PaneDriver.ShowPane(host)

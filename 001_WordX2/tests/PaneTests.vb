@@ -177,7 +177,11 @@ Public Class PaneTests
             Assert.Same(doc.CentralTopic, doc.Selection.PrimaryTopic)
             Assert.True(Pane.cbo_SelectStyle.Enabled)
             Assert.True(doc.CentralTopic.Icons.HasCustomIcon(Variables.SWordXMapMarkerGreen))
+            ' Closing resets the pane and leaves the selected (central) topic's options as they were.
+            Dim options = Function() {"attrWordExportValue", "attrTitlePage", "attrTaskInfo", "attrStandardIcons", "attrWordIndentValue"}.Select(Function(a) Attr(doc.CentralTopic, a)).ToList()
+            Dim before = options()
             host.App.Close(doc)
+            Assert.Equal(before, options())
             Assert.False(Pane.cbo_SelectStyle.Enabled)
             Assert.Equal("Set Topic Style", Pane.cbo_SelectStyle.Text)
         End Using
@@ -228,6 +232,15 @@ Public Class PaneTests
             Find(doc, "Budget")(Ns).SetAttributeValue("attrTableStyleName", "Table Grid")
             Click(Pane.pb_SelectAllMatchingTableStyles)
             Assert.Equal({"Budget", "Goals", "Owner"}, Selected(doc))
+            ' A topic new to WordX given only a table style, with others, loads into the pane on its own.
+            Dim callout = Find(doc, "Review quarterly")
+            doc.Selection.Add(callout)
+            Choose(Pane.cbo_SetTableStyle, "Table Grid")
+            Using answers = AddInHost.AnswerDialogs(DialogResult.OK)
+                callout.SelectOnly()
+                Assert.Empty(answers.Seen)
+            End Using
+            Assert.Equal({"Table Grid", "0", "True"}, {Pane.cbo_SetTableStyle.Text, Pane.nud_Indent.Value.ToString(), Pane.tvWordX.Nodes(1).Nodes(0).Enabled.ToString()})
         End Using
     End Sub
 
@@ -393,11 +406,20 @@ Public Class PaneTests
             ShowPane(host)
             Dim doc = OpenWordXMap(host)
             Dim goals = Find(doc, "Goals")
-            goals.SelectOnly()
-            Pane.btnClearTopic.PerformClick()
-            Assert.False(goals.HasAttributesNamespace(Ns) OrElse goals.Icons.HasCustomIcon(Variables.SWordXMapMarkerGreen))
-            Assert.False(Pane.cbo_SelectStyle.Enabled)
-            Assert.True(doc.CentralTopic.HasAttributesNamespace(Ns))
+            Dim settings = Configuration.WordXSettings.Current
+            settings.UseDefaultExportOptions = True
+            Try
+                ' A topic with an indent: the pane's reset writes nothing onto it, the map or the defaults.
+                goals.SelectOnly()
+                Pane.nud_Indent.Value = 2
+                Pane.tvWordX.Nodes(0).Nodes(0).Checked = True
+                Pane.btnClearTopic.PerformClick()
+                Assert.False(goals.HasAttributesNamespace(Ns) OrElse {Variables.SWordXMapMarkerGreen, Variables.SWordXMapMarkerOrange, Variables.SWordXMapMarkerRed}.Any(AddressOf goals.Icons.HasCustomIcon))
+                Assert.False(Pane.cbo_SelectStyle.Enabled)
+                Assert.Equal({"1", "True"}, {Attr(doc.CentralTopic, "attrTitlePage"), settings.UseDefaultExportOptions.ToString()})
+            Finally
+                settings.UseDefaultExportOptions = False
+            End Try
             Find(doc, "Budget").SelectOnly()
             Dim shown As New List(Of String)
             For Each answer In {DialogResult.No, DialogResult.Yes}

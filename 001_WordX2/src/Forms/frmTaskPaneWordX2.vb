@@ -16,8 +16,9 @@ Partial Public Class frmTaskPaneWordX2
     Private i_invalidTopicCnt As Integer = 0
 
     ''' <summary>
-    ''' While True, tvWordX_AfterCheck ignores every check change, so code can set checkboxes to
-    ''' mirror a topic without those changes being written back onto the selected topics.
+    ''' While True, tvWordX_AfterCheck and nud_Indent_ValueChanged ignore every change, so code can
+    ''' set checkboxes and the indent to mirror a topic without those changes being written back
+    ''' onto the selected topics.
     ''' </summary>
     Friend Property SynchronisingTree As Boolean = False
 
@@ -192,6 +193,7 @@ Partial Public Class frmTaskPaneWordX2
     ''' is stored as text, for example 3 becomes "3".
     ''' </summary>
     Private Sub nud_Indent_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles nud_Indent.ValueChanged
+        If SynchronisingTree Then Return
         Dim o_Document As Mindjet.MindManager.Interop.Document = Connect.WordXMm.ActiveDocument
         If o_Document IsNot Nothing Then
             Dim o_Selection As Mindjet.MindManager.Interop.Selection = o_Document.Selection

@@ -99,8 +99,9 @@ Partial Module Export
             MsgBox(ex.Message)
         Finally
             ' Runs on every exit, including the early returns after preflight, collection or
-            ' initialisation failures. _context is cleared so no Word or map objects outlive the
-            ' export.
+            ' initialisation failures and a failure midway. The progress form is hidden, and
+            ' _context is cleared so no Word or map objects outlive the export.
+            FrmExport.Hide()
             Exporting.ExportCleanup.Abort(_context)
             Exporting.ExportCleanup.DeleteTemporaryFiles()
             _context = Nothing

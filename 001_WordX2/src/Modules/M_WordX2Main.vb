@@ -125,11 +125,11 @@ Namespace Modules
                         FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(10).Enabled = True
                         FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(11).Enabled = True
                         FrmTaskPaneWordX2.nud_Indent.Enabled = True
-                        ' CDec needs a numeric attribute value. An empty or non-numeric value
-                        ' throws InvalidCastException, and a number outside the control's Minimum
-                        ' and Maximum throws ArgumentOutOfRangeException. Either way the Finally
-                        ' still restores SynchronisingTree.
-                        FrmTaskPaneWordX2.nud_Indent.Value = CDec(o_Document.Selection.PrimaryTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrWordIndentValue"))
+                        ' Val reads an empty indent (a topic that has only a table style, set with
+                        ' others selected) as 0. A number outside the control's Minimum and Maximum
+                        ' throws ArgumentOutOfRangeException; the Finally still restores
+                        ' SynchronisingTree.
+                        FrmTaskPaneWordX2.nud_Indent.Value = CDec(Val(o_Document.Selection.PrimaryTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrWordIndentValue")))
                         FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(0).Enabled = True
                         ' Map-level options live on the central topic, not the selected topic.
                         ' Only the exact text "1" checks a node; empty or any other value unchecks
@@ -334,65 +334,71 @@ Namespace Modules
         End Sub
 
         ''' <summary>
-        ''' This performs the same reset as the no-map branch of sub_checkWordXDocument but does not
-        ''' raise SynchronisingTree. Its changes therefore run under whatever value the flag already
-        ''' has.
+        ''' This performs the same reset as the no-map branch of sub_checkWordXDocument, also with
+        ''' SynchronisingTree raised, so the reset writes nothing back onto the topics, the central
+        ''' topic or the default options.
         ''' </summary>
         Sub s_WordXMenuIsInActive()
-            FrmTaskPaneWordX2.btnClearMap.Enabled = False
-            FrmTaskPaneWordX2.btnClearTopic.Enabled = False
-            FrmTaskPaneWordX2.btn_Icons.Enabled = False
-            FrmTaskPaneWordX2.cbo_SelectStyle.Enabled = False
-            FrmTaskPaneWordX2.cbo_SetTableStyle.Enabled = False
-            FrmTaskPaneWordX2.nud_Indent.Enabled = False
-            FrmTaskPaneWordX2.cbo_SelectStyle.Text = "Set Topic Style"
-            FrmTaskPaneWordX2.cbo_SetTableStyle.Text = "Set Table Style"
-            FrmTaskPaneWordX2.nud_Indent.Value = CDec(0)
-            FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(0).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(0).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(1).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(1).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(2).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(2).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(3).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(3).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(4).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(4).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(0).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(0).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(1).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(1).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(2).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(2).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(3).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(3).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(4).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(4).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(5).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(5).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(6).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(6).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(7).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(7).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(8).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(8).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(9).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(9).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(10).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(10).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(11).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(11).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(12).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(12).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(13).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(13).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(14).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(14).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(15).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(15).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.tvWordX.Nodes(2).Enabled = False
-            FrmTaskPaneWordX2.tvWordX.Nodes(2).CheckState = Windows.Forms.CheckState.Unchecked
-            FrmTaskPaneWordX2.btn_Export.Enabled = False
+            Dim previousSuppressState As Boolean = FrmTaskPaneWordX2.SynchronisingTree
+            FrmTaskPaneWordX2.SynchronisingTree = True
+            Try
+                FrmTaskPaneWordX2.btnClearMap.Enabled = False
+                FrmTaskPaneWordX2.btnClearTopic.Enabled = False
+                FrmTaskPaneWordX2.btn_Icons.Enabled = False
+                FrmTaskPaneWordX2.cbo_SelectStyle.Enabled = False
+                FrmTaskPaneWordX2.cbo_SetTableStyle.Enabled = False
+                FrmTaskPaneWordX2.nud_Indent.Enabled = False
+                FrmTaskPaneWordX2.cbo_SelectStyle.Text = "Set Topic Style"
+                FrmTaskPaneWordX2.cbo_SetTableStyle.Text = "Set Table Style"
+                FrmTaskPaneWordX2.nud_Indent.Value = CDec(0)
+                FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(0).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(0).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(1).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(1).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(2).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(2).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(3).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(3).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(4).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(4).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(0).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(0).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(1).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(1).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(2).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(2).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(3).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(3).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(4).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(4).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(5).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(5).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(6).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(6).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(7).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(7).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(8).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(8).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(9).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(9).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(10).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(10).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(11).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(11).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(12).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(12).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(13).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(13).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(14).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(14).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(15).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(15).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.tvWordX.Nodes(2).Enabled = False
+                FrmTaskPaneWordX2.tvWordX.Nodes(2).CheckState = Windows.Forms.CheckState.Unchecked
+                FrmTaskPaneWordX2.btn_Export.Enabled = False
+            Finally
+                FrmTaskPaneWordX2.SynchronisingTree = previousSuppressState
+            End Try
         End Sub
 
 
