@@ -56,13 +56,16 @@ class HostWindow : Form
         maps.Format += (s, e) => e.Value = Path.GetFileName(((MM.Document)e.ListItem).FullName);
         maps.SelectionChangeCommitted += (s, e) => { app.Activate((MM.Document)maps.SelectedItem); Sync(); };
         timer.Tick += (s, e) => Sync();
+        // What escapes a handler on this thread (the add-in's forms included) is reported; the host stays open.
+        Application.ThreadException += (s, e) => Report("An event handler", e.Exception);
     }
 
     int Major => int.Parse(version.Split('.')[0]);
 
-    protected override void OnLoad(EventArgs e)
+    // Once the window shows, so that its status line can be seen behind an add-in's start-up forms.
+    protected override void OnShown(EventArgs e)
     {
-        base.OnLoad(e);
+        base.OnShown(e);
         RegisterTypeLib();
         app = new MM.Application(Handle.ToInt32(), version);
         LoadAddIns();
@@ -248,7 +251,7 @@ class HostWindow : Form
     {
         if (!panes.TryGetValue(pane, out var shown))
         {
-            var box = new Panel { Dock = DockStyle.Right, BorderStyle = BorderStyle.FixedSingle };
+            var box = new Panel { Dock = DockStyle.Right, BorderStyle = BorderStyle.FixedSingle, AutoScroll = true };
             var window = Control.FromHandle(new IntPtr(pane.Handle));
             if (window is Form form)
             {
@@ -257,6 +260,7 @@ class HostWindow : Form
             }
             if (window != null)
             {
+                box.AutoScrollMinSize = new Size(0, window.Height); // scrolls when the window is lower than the pane
                 window.Dock = DockStyle.Fill;
                 box.Controls.Add(window);
                 window.Show();
@@ -269,8 +273,8 @@ class HostWindow : Form
             foreach (var c in new Control[] { box, tabs, status, ribbon }) c.SendToBack(); // docking order: ribbon, status, tabs, panes
             panes[pane] = shown = (box, tab);
         }
+        shown.box.Width = pane.Width; // before hiding: a hidden TreeView (Mono) keeps its scroll bar where it was
         shown.box.Visible = pane.Visible;
-        shown.box.Width = pane.Width;
         shown.tab.Visible = pane.TabVisible;
     }
 
