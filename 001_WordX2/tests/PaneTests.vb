@@ -192,6 +192,14 @@ Public Class PaneTests
         Using host As New AddInHost
             ShowPane(host)
             Dim doc = OpenWordXMap(host)
+            ' A map refreshed from its cache keeps the indent of its selected topic, whatever the pane showed before.
+            Find(doc, "Goals").SelectOnly()
+            Pane.nud_Indent.Value = 1
+            Dim other = OpenWordXMap(host)
+            Find(other, "Goals").SelectOnly()
+            Pane.nud_Indent.Value = 2
+            host.App.Activate(doc)
+            Assert.Equal("1", Attr(Find(doc, "Goals"), "attrWordIndentValue"))
             Dim central = doc.CentralTopic
             Dim template = Attr(central, "attrWordTemplatePath")
             central(Ns).SetAttributeValue("attrStyleString", "Cached,")

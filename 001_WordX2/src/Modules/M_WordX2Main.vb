@@ -30,9 +30,17 @@ Namespace Modules
                 Dim sStyleString As String = Connect.WordXMm.ActiveDocument.CentralTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrStyleString")
                 Dim sTableString As String = Connect.WordXMm.ActiveDocument.CentralTopic(WordXAttributes.NamespaceUri).GetAttributeValue("attrTableString")
                 PopulateStyleComboBoxes(sStyleString, sTableString)
-                FrmTaskPaneWordX2.nud_Indent.Value = CDec(0)
-                FrmTaskPaneWordX2.cbo_SelectStyle.Text = "Set Topic Style"
-                FrmTaskPaneWordX2.cbo_SetTableStyle.Text = "Set Table Style"
+                ' The pane's reset runs with SynchronisingTree raised, as the other resets do, so it
+                ' writes nothing onto the topics still selected in the map that has just become active.
+                Dim previousSuppressState As Boolean = FrmTaskPaneWordX2.SynchronisingTree
+                FrmTaskPaneWordX2.SynchronisingTree = True
+                Try
+                    FrmTaskPaneWordX2.nud_Indent.Value = CDec(0)
+                    FrmTaskPaneWordX2.cbo_SelectStyle.Text = "Set Topic Style"
+                    FrmTaskPaneWordX2.cbo_SetTableStyle.Text = "Set Table Style"
+                Finally
+                    FrmTaskPaneWordX2.SynchronisingTree = previousSuppressState
+                End Try
             Else
                 If File.Exists(SCurrentWordTemplate) Then
                     Dim oRefreshForm As New FrmStyleRefresh
