@@ -66,18 +66,28 @@ Public Class ExportTests
             Dim picture = Convert.ToBase64String(File.ReadAllBytes(Variables.ImageDirectory & "P1.png"))
             Dim mapFile = Path.Combine(host.Folder, "small.mmap")
             File.WriteAllText(mapFile, "<map><topic text=""Plan""><topic text=""Goals""><notes>&lt;p&gt;Why we plan.&lt;/p&gt;</notes>" &
-                "<topic text=""Ask"" kind=""callout""/><topic text=""Costs""/></topic><topic text=""Budget""><image>" & picture & "</image></topic></topic></map>")
+                "<topic text=""Ask"" kind=""callout""/><topic text=""Costs""/></topic><topic text=""Budget""><image>" & picture & "</image></topic>" &
+                "<topic text=""Ship""><notes>&lt;p&gt;Nearly there.&lt;img src=""" & Variables.ImageDirectory & "P1.png""/&gt;&lt;/p&gt;</notes><task complete=""95""/></topic></topic></map>")
             Dim doc = MakeWordXMap(host.App.Open(mapFile))
             Dim goals = PaneDriver.Find(doc, "Goals")
             goals(PaneDriver.Ns).SetAttributeValue("attrTopicNotes", "1")
             goals(PaneDriver.Ns).SetAttributeValue("attrCallOuts", "1")
             PaneDriver.Find(doc, "Costs")(PaneDriver.Ns).SetAttributeValue("attrWordIndentValue", "1")
             PaneDriver.Find(doc, "Budget")(PaneDriver.Ns).SetAttributeValue("attrTopicImage", "1")
+            ' A task at 95 % with its icon and information, and notes whose picture lies outside
+            ' the notes' image folders.
+            For Each name In {"attrTopicNotes", "attrTaskInfo", "attrTaskIcons"}
+                PaneDriver.Find(doc, "Ship")(PaneDriver.Ns).SetAttributeValue(name, "1")
+            Next
+            Directory.CreateDirectory(Path.Combine(host.Folder, "Images"))
+            File.Copy(Variables.ImageDirectory & "90.png", Path.Combine(host.Folder, "Images", "90.png"))
             ' A click on a topic; the pane then offers Export.
             goals.SelectOnly()
 
+            Dim lines = Export(host)
             Assert.Equal({"Title|Plan", "Heading1|Goals", "Normal|Why we plan.", "Table|" & WordXSettings.Current.CalloutText & "|Ask",
-                          "Heading2|Costs|ind=360", "Heading1|Budget", "Normal|[picture]"}, Export(host))
+                          "Heading2|Costs|ind=360", "Heading1|Budget", "Normal|[picture]", "Heading1|Ship", "Table|[picture]", "Normal|Nearly there.[picture]"}, lines.Take(10))
+            Assert.StartsWith("Table|" & WordXSettings.Current.TaskInformationText & "||Priority|None|Complete|[picture]95%|", lines(10))
             Dim log = File.ReadAllText(Diagnostics.DiagnosticLogger.LogFilePath)
             Assert.Contains("Export completed successfully.", log.Substring(log.LastIndexOf("Export session started.")))
         End Using

@@ -341,7 +341,7 @@ Partial Module Export
                                 shp = tableIcons.Rows.Item(1).Cells.Item(iColumnCounter).Range.InlineShapes.AddPicture(Variables.ResourceDirectory + "Images\65.png")
                             ElseIf topic.Task.Complete > 65 And topic.Task.Complete <= 75 Then
                                 shp = tableIcons.Rows.Item(1).Cells.Item(iColumnCounter).Range.InlineShapes.AddPicture(Variables.ResourceDirectory + "Images\75.png")
-                            ElseIf topic.Task.Complete > 75 And topic.Task.Complete <= 90 Then
+                            ElseIf topic.Task.Complete > 75 And topic.Task.Complete < 100 Then
                                 shp = tableIcons.Rows.Item(1).Cells.Item(iColumnCounter).Range.InlineShapes.AddPicture(Variables.ResourceDirectory + "Images\90.png")
                             ElseIf topic.Task.Complete = 100 Then
                                 shp = tableIcons.Rows.Item(1).Cells.Item(iColumnCounter).Range.InlineShapes.AddPicture(Variables.ResourceDirectory + "Images\100.png")
@@ -437,14 +437,15 @@ Partial Module Export
                     Dim pathStartPosition As Integer = notesXHtml.IndexOf("<img src=", StringComparison.Ordinal) + 10
                     ' Skips the nine characters of <img src= plus the opening quote, so the path
                     ' starts at its first character.
-                    Dim pathEndPosition As Integer = notesXHtml.IndexOf("NotesImagesLarge", StringComparison.Ordinal) + 17
+                    Dim pathEndPosition As Integer = notesXHtml.IndexOf("NotesImagesLarge", pathStartPosition, StringComparison.Ordinal) + 17
                     ' The end index points past "NotesImagesLarge" (16 characters) and the
                     ' backslash after it. filePath is the folder prefix up to and including that
-                    ' backslash, and only the first image tag sets it.
-                    Dim filePath As String = notesXHtml.Substring(pathStartPosition, pathEndPosition - pathStartPosition)
+                    ' backslash, and only the first image tag sets it: when that image's source
+                    ' lies elsewhere, nothing is redirected.
+                    Dim filePath As String = notesXHtml.Substring(pathStartPosition, Math.Max(pathEndPosition - pathStartPosition, 0))
 
                     'replace temp text note images with parent doc temp folder
-                    While notesXHtml.Contains(filePath)
+                    While filePath.Contains("NotesImagesLarge") AndAlso Not filePath.Contains("""") AndAlso notesXHtml.Contains(filePath)
                         ' Every image that points into the large-image folder is redirected to
                         ' TempNotesImages. Later tags that point elsewhere are left as they are.
                         notesXHtml = notesXHtml.Replace(filePath, Variables.ResourceDirectory + "Temp\TempNotesImages\")
@@ -708,7 +709,7 @@ Partial Module Export
             itCompleteImagePath = Variables.ResourceDirectory + "Images\65.png"
         ElseIf tComplete > 65 And tComplete <= 75 Then
             itCompleteImagePath = Variables.ResourceDirectory + "Images\75.png"
-        ElseIf tComplete > 75 And tComplete <= 90 Then
+        ElseIf tComplete > 75 And tComplete < 100 Then
             itCompleteImagePath = Variables.ResourceDirectory + "Images\90.png"
         ElseIf tComplete = 100 Then
             itCompleteImagePath = Variables.ResourceDirectory + "Images\100.png"
