@@ -249,6 +249,17 @@ Public Class PaneTests
                 Assert.Empty(answers.Seen)
             End Using
             Assert.Equal({"Table Grid", "0", "True"}, {Pane.cbo_SetTableStyle.Text, Pane.nud_Indent.Value.ToString(), Pane.tvWordX.Nodes(1).Nodes(0).Enabled.ToString()})
+            ' A style committed with a topic new to WordX among those selected: the excluded
+            ' topic keeps its include value and indent.
+            goals(Ns).SetAttributeValue("attrWordExportValue", "0")
+            goals.SelectOnly()
+            doc.Selection.Add(Find(doc, "Open questions"))
+            Choose(Pane.cbo_SelectStyle, "Heading 2")
+            Assert.Equal({"Heading 2", "0", "2"}, {"attrWordStyleName", "attrWordExportValue", "attrWordIndentValue"}.Select(Function(a) Attr(goals, a)))
+            ' A click on the map's background leaves nothing selected; a style then changes nothing.
+            doc.Selection.GetType().GetMethod("Set", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(doc.Selection, {New List(Of Topic), Nothing})
+            Choose(Pane.cbo_SelectStyle, "Heading 3")
+            Assert.Equal("Heading 2", Attr(goals, "attrWordStyleName"))
         End Using
     End Sub
 

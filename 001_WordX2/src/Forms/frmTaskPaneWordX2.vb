@@ -152,24 +152,32 @@ Partial Public Class frmTaskPaneWordX2
                         ' Export Options", found by position, so reordering the nodes in the
                         ' designer changes which option is ticked here.
                         Me.tvWordX.Nodes(1).Nodes(0).Enabled = True
-                        Me.tvWordX.Nodes(1).Nodes(0).CheckState = CheckState.Checked
-                        Me.nud_Indent.Enabled = True
-                        ' A change of Value runs nud_Indent_ValueChanged, which writes the indent
-                        ' onto every selected topic, not only this one.
-                        Me.nud_Indent.Value = 0
-                        ' Written explicitly because ValueChanged does not fire when the value was
-                        ' already 0, and the new topic still needs an indent attribute.
+                        ' The pane only mirrors this topic here: with SynchronisingTree raised,
+                        ' AfterCheck and ValueChanged write nothing onto the other selected topics.
+                        Dim previousSuppressState As Boolean = SynchronisingTree
+                        SynchronisingTree = True
+                        Try
+                            Me.tvWordX.Nodes(1).Nodes(0).CheckState = CheckState.Checked
+                            Me.nud_Indent.Enabled = True
+                            Me.nud_Indent.Value = 0
+                        Finally
+                            SynchronisingTree = previousSuppressState
+                        End Try
+                        ' The new topic's indent attribute is written here alone.
                         o_SelectedTopic.Attributes(WordXAttributes.NamespaceUri).SetAttributeValue("attrWordIndentValue", CStr(nud_Indent.Value))
                     End If
                 Next
             End If
         End If
         ' Select the Primary Topic on exiting the dropdown to give the User greater feedback.
-        WordX2.Modules.M_WordX2Main.sub_checkWordXDocument(o_Document)
-        ' SelectOnly narrows the selection to the primary topic, so later changes made in the pane
-        ' (indent, table style, tree options) apply to that topic alone until the user selects
-        ' again.
-        o_Document.Selection.PrimaryTopic.SelectOnly()
+        ' With no map or nothing selected there is nothing to show.
+        If o_Document IsNot Nothing AndAlso o_Document.Selection.PrimaryTopic IsNot Nothing Then
+            WordX2.Modules.M_WordX2Main.sub_checkWordXDocument(o_Document)
+            ' SelectOnly narrows the selection to the primary topic, so later changes made in the
+            ' pane (indent, table style, tree options) apply to that topic alone until the user
+            ' selects again.
+            o_Document.Selection.PrimaryTopic.SelectOnly()
+        End If
     End Sub
 
     ''' <summary>
