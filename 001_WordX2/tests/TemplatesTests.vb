@@ -15,18 +15,24 @@ Public Class TemplatesTests
     ''' progress form to finish.
     ''' </summary>
     Private Shared Sub ApplyThroughDialog(work As Action(Of frmTemplates))
-        Using OnDialogs(Sub(f)
-                            Dim templates = TryCast(f, frmTemplates)
-                            If templates Is Nothing Then Exit Sub
-                            work(templates)
-                            templates.btn_Apply.PerformClick()
-                        End Sub)
-            Pane.btn_Templates.PerformClick()
-        End Using
-        Dim progress = WinApp.OpenForms.OfType(Of frmApplyStylesProgress)().Single()
-        WaitFor(Function() Not progress.BackgroundWorker1.IsBusy)
-        Assert.Equal("Completed - Good to go!", progress.Label2.Text)
-        progress.btn_CloseApply.PerformClick()
+        ' As under a debugger: a control touched from another thread than its window's throws.
+        System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = True
+        Try
+            Using OnDialogs(Sub(f)
+                                Dim templates = TryCast(f, frmTemplates)
+                                If templates Is Nothing Then Exit Sub
+                                work(templates)
+                                templates.btn_Apply.PerformClick()
+                            End Sub)
+                Pane.btn_Templates.PerformClick()
+            End Using
+            Dim progress = WinApp.OpenForms.OfType(Of frmApplyStylesProgress)().Single()
+            WaitFor(Function() Not progress.BackgroundWorker1.IsBusy)
+            Assert.Equal({"Completed - Good to go!", progress.pb1.Maximum.ToString()}, {progress.Label2.Text, progress.pb1.Value.ToString()})
+            progress.btn_CloseApply.PerformClick()
+        Finally
+            System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
+        End Try
     End Sub
 
     <Fact>

@@ -20,6 +20,19 @@ Public Class frmApplyStylesProgress
     Inherits System.Windows.Forms.Form
     Private _myAnimator As FormAnimator = New FormAnimator(Me, FormAnimator.AnimationMethod.Slide, FormAnimator.AnimationDirection.Down, FormAnimator.AnimationDirection.Up, 250)
 
+    ''' <summary>
+    ''' The window thread's context, taken in the constructor. The worker changes this form's
+    ''' controls, the map's selection and the pane's lists only through OnWindowThread.
+    ''' </summary>
+    Private _windowThread As System.Threading.SynchronizationContext
+
+    ''' <summary>
+    ''' Runs work on the window thread and waits for it to finish.
+    ''' </summary>
+    Private Sub OnWindowThread(work As Action)
+        _windowThread.Send(Sub(state) work(), Nothing)
+    End Sub
+
     Private Sub bgw_DoWOrk(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         ' Timing covers the whole run and is logged on both success and failure.
         Dim applyStylesStopwatch = Stopwatch.StartNew()
@@ -28,31 +41,31 @@ Public Class frmApplyStylesProgress
 
         ' Do work loop on Background worker here
         Dim applyStylesMapDocument As Document = Connect.WordXMm.ActiveDocument
-        Dim applyStylesCentralTopic As Topic = applyStylesMapDocument.CentralTopic
+        Dim applyStylesCentralTopic As Topic = applyStylesMapDocument?.CentralTopic
 
         Dim currentSettings As WordXSettings = WordXSettings.Current
         Dim useDefaultWordStyles = currentSettings.UseDefaultWordStyles
 
         Dim topicsInitialized As List(Of Topic) = Nothing
 
-        If useDefaultWordStyles = True Then
+        If useDefaultWordStyles = True AndAlso applyStylesMapDocument IsNot Nothing Then
             topicsInitialized = GetTopicsToInitialize(applyStylesMapDocument)
 
             ' One step for loading the template styles plus one per topic; with 10 topics the
             ' maximum is 11.
-            Me.pb1.Maximum = topicsInitialized.Count + 1
+            OnWindowThread(Sub() Me.pb1.Maximum = topicsInitialized.Count + 1)
 
         Else
             ' Only the style-loading step remains when topic defaults are off.
-            Me.pb1.Maximum = 1
+            OnWindowThread(Sub() Me.pb1.Maximum = 1)
         End If
 
-        Me.pb1.Value = 0
+        OnWindowThread(Sub() Me.pb1.Value = 0)
         ' The bar animates without a value while the catalog loads and switches back to Metro at
         ' the first increment.
-        Me.pb1.ProgressStyle = ProgressBarStyles.WaitingGradient
+        OnWindowThread(Sub() Me.pb1.ProgressStyle = ProgressBarStyles.WaitingGradient)
 
-        Me.Label2.Text = "Getting MS Word Styles..."
+        OnWindowThread(Sub() Me.Label2.Text = "Getting MS Word Styles...")
         ' Get the Word Template Catalog
 
         Try
@@ -113,11 +126,11 @@ Public Class frmApplyStylesProgress
                     applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrStandardIcons", "0")
                     applyStylesCentralTopic.Item(WordXAttributes.NamespaceUri).SetAttributeValue("attrTaskIcons", "0")
 
-                    Me.Label2.Text = "Styles retrieved..."
+                    OnWindowThread(Sub() Me.Label2.Text = "Styles retrieved...")
 
                     ' Set the progress bar to show the latest value
-                    Me.pb1.Increment()
-                    Me.pb1.ProgressStyle = ProgressBarStyles.Metro
+                    OnWindowThread(Sub() Me.pb1.Increment())
+                    OnWindowThread(Sub() Me.pb1.ProgressStyle = ProgressBarStyles.Metro)
                 End If
 
 
@@ -153,7 +166,7 @@ Public Class frmApplyStylesProgress
                         For Each topicToInitialize As Topic In topicsInitialized
 
                             ' Do some time-consuming work on this thread.
-                            Me.Label2.Text = "Processing Topic: " + topicToInitialize.Text
+                            OnWindowThread(Sub() Me.Label2.Text = "Processing Topic: " + topicToInitialize.Text)
 
                             ' Force the attributes to the current WordX template
                             With topicToInitialize.Item(WordXAttributes.NamespaceUri)
@@ -194,14 +207,14 @@ Public Class frmApplyStylesProgress
                                 topicToInitialize.Icons.AddCustomIcon(Variables.ImageDirectory + "W_Green_32.png", True)
                             End If
                             ' Set the progress bar to show the latest value
-                            Me.pb1.Increment()
+                            OnWindowThread(Sub() Me.pb1.Increment())
 
                         Next
 
                         ' The Close button is enabled only after every topic has been processed.
-                        Me.Label2.Text = "Completed - Good to go!"
+                        OnWindowThread(Sub() Me.Label2.Text = "Completed - Good to go!")
                         ' Once we're done, enable the Close Button
-                        Me.btn_CloseApply.Enabled = True
+                        OnWindowThread(Sub() Me.btn_CloseApply.Enabled = True)
 
                     Catch ex As Exception
                         DiagnosticLogger.LogError("Default Word styles could not be applied to the map.", ex)
@@ -213,16 +226,16 @@ Public Class frmApplyStylesProgress
                     End Try
 
                 Else
-                    Me.Label2.Text = "Completed - Good to go!"
+                    OnWindowThread(Sub() Me.Label2.Text = "Completed - Good to go!")
                     ' Once we're done, enable the Close Button
-                    Me.btn_CloseApply.Enabled = True
+                    OnWindowThread(Sub() Me.btn_CloseApply.Enabled = True)
                 End If
 
                 'Applying Word Template Processing
-                applyStylesCentralTopic.SelectOnly()
+                OnWindowThread(Sub() applyStylesCentralTopic.SelectOnly())
 
                 ' This runs only after all central topic attributes have been written.
-                s_RefreshStyleComboBoxes()
+                OnWindowThread(Sub() s_RefreshStyleComboBoxes())
 
                 applyStylesStopwatch.Stop()
                 Dim topicsProcessedCount = 0
@@ -270,6 +283,7 @@ Public Class frmApplyStylesProgress
         ' Add any initialization after the InitializeComponent() call.
 
         Me.BackgroundWorker1.WorkerSupportsCancellation = True
+        _windowThread = System.Threading.SynchronizationContext.Current
 
         ' The worker is started here in the constructor, so it runs before the form is shown.
         If Me.BackgroundWorker1.IsBusy <> True Then
