@@ -78,13 +78,17 @@ Public Class UpdateCheckTests
 
     <Fact>
     Public Sub NeverCheckedStartsTheThirtyDaysToday()
-        M_Registry_Functions.SetRegistryKeyStringSetting("wx2UpdateSite", _site)
-        M_Registry_Functions.SetRegistryKeyStringSetting("DateLastUpdateChecked", "01/01/2001 00:00:00")
+        ' Where dates are written day first with dots too.
+        For Each culture In {New Globalization.CultureInfo("de-DE"), Globalization.CultureInfo.InvariantCulture}
+            Thread.CurrentThread.CurrentCulture = culture
+            M_Registry_Functions.SetRegistryKeyStringSetting("wx2UpdateSite", _site)
+            M_Registry_Functions.SetRegistryKeyStringSetting("DateLastUpdateChecked", "01/01/2001 00:00:00")
 
-        MCheckForUpdates.CheckForWordXUpdate()
+            MCheckForUpdates.CheckForWordXUpdate()
 
-        Assert.Empty(_requests)
-        Assert.Equal(Date.UtcNow.Date, M_Registry_Functions.F_GetDateLastUpdateChecked().Date)
+            Assert.Empty(_requests)
+            Assert.Equal(Date.UtcNow.Date, M_Registry_Functions.F_GetDateLastUpdateChecked().Date)
+        Next
     End Sub
 
     <Fact>

@@ -39,9 +39,9 @@ Module MCheckForUpdates
         Dim dtTodaysDate As Date
 
         dtLastCheckDate = M_Registry_Functions.F_GetDateLastUpdateChecked
-        ' A stored value that prints as this sentinel counts as never checked, so today is saved
-        ' and the 30-day wait starts now.
-        If dtLastCheckDate.ToString = "01/01/2001 00:00:00" Then
+        ' The marker date that InitiateRegistrySettings stores counts as never checked, whatever
+        ' the culture's date format, so today is saved and the 30-day wait starts now.
+        If dtLastCheckDate = #1/1/2001# Then
             dtTodaysDate = DateTime.UtcNow
             M_Registry_Functions.SetDateOfLastUpdate(dtTodaysDate)
             dtLastCheckDate = dtTodaysDate
