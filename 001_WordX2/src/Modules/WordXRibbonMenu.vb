@@ -41,7 +41,7 @@ Module WordXRibbonMenu
 
         If ribbonHomeTab IsNot Nothing Then
             ' Checks for the group URI "uriWordX2" so that running initialisation again does not
-            ' add a second group.
+            ' add a second group, but puts the new button into the one there.
             Dim Exists As Boolean = ribbonHomeTab.Groups().Cast(Of RibbonGroup)().Any(Function(t_RibbonGroup) _
                                            t_RibbonGroup.Uri = "uriWordX2")
 
@@ -54,6 +54,9 @@ Module WordXRibbonMenu
             If Not Exists Then
                 _wXSupportRibbonGroup = ribbonHomeTab.Groups.Add _
                     (NewIndex, "WordX 4", "uriWordX2", "")
+            Else
+                _wXSupportRibbonGroup = ribbonHomeTab.Groups().Cast(Of RibbonGroup)().First(Function(t_RibbonGroup) _
+                                           t_RibbonGroup.Uri = "uriWordX2")
             End If
 
             '   Create a command and insert it into the new ribbon group
