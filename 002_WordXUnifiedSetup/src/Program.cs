@@ -10,9 +10,10 @@ namespace WordXUnifiedSetup {
   internal static class Program {
     const string TypeLib = @"SOFTWARE\Classes\TypeLib\{1E1D4AF9-6640-49C1-A33B-8CE8B47C9785}";
     /// <summary>
-    /// With /uninstall and an architecture, only removal runs and no setup form opens.
+    /// With /uninstall and an architecture, only removal runs and no setup form opens; a third
+    /// argument /quiet (the registered quiet command) runs it without any window.
     /// </summary>
-    [STAThread] static void Main(string[] args){ if(args.Length>=2 && args[0].Equals("/uninstall",StringComparison.OrdinalIgnoreCase)){ Uninstall(args[1]); return; } Application.EnableVisualStyles(); var hosts=Detect(); if(hosts.Count==0){MessageBox.Show("MindManager 23, 24, 25 or 26 was not detected.","WordX 4",MessageBoxButtons.OK,MessageBoxIcon.Warning);return;} Application.Run(new SetupForm(hosts));}
+    [STAThread] static void Main(string[] args){ if(args.Length>=2 && args[0].Equals("/uninstall",StringComparison.OrdinalIgnoreCase)){ Uninstall(args[1], args.Length>=3 && args[2].Equals("/quiet",StringComparison.OrdinalIgnoreCase)); return; } Application.EnableVisualStyles(); var hosts=Detect(); if(hosts.Count==0){MessageBox.Show("MindManager 23, 24, 25 or 26 was not detected.","WordX 4",MessageBoxButtons.OK,MessageBoxIcon.Warning);return;} Application.Run(new SetupForm(hosts));}
     /// <summary>
     /// Both registry views may report one install, so entries with the same version and path are
     /// kept once.
@@ -43,7 +44,7 @@ namespace WordXUnifiedSetup {
     /// before msiexec runs.
     /// </summary>
     static void InstallUninstallHandler(string arch){string dir=Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData),"BrimeVia","WordX2");Directory.CreateDirectory(dir);string dst=Path.Combine(dir,"WordX_Setup.exe");if(!string.Equals(Assembly.GetExecutingAssembly().Location,dst,StringComparison.OrdinalIgnoreCase))File.Copy(Assembly.GetExecutingAssembly().Location,dst,true);var view=arch=="x64"?RegistryView.Registry64:RegistryView.Registry32;using(var root=RegistryKey.OpenBaseKey(RegistryHive.LocalMachine,view))using(var k=root.OpenSubKey(@"SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall\"+Product(arch),true)){if(k==null)throw new InvalidOperationException("WordX 4 uninstall registration was not found.");string cmd="\""+dst+"\" /uninstall "+arch;k.SetValue("UninstallString",cmd,RegistryValueKind.String);k.SetValue("QuietUninstallString",cmd+" /quiet",RegistryValueKind.String);}}
-    static void Uninstall(string arch){try{ApplyRegistrations(arch,new HashSet<int>());var p=new Process();p.StartInfo=new ProcessStartInfo("msiexec.exe","/x "+Product(arch)+" /passive /norestart"){UseShellExecute=true};p.Start();p.WaitForExit();if(p.ExitCode!=0&&p.ExitCode!=1605&&p.ExitCode!=3010)MessageBox.Show("WordX 4 uninstall returned error "+p.ExitCode+".","WordX 4",MessageBoxButtons.OK,MessageBoxIcon.Error);}catch(Exception ex){MessageBox.Show("WordX 4 could not be uninstalled.\r\n\r\n"+ex.Message,"WordX 4",MessageBoxButtons.OK,MessageBoxIcon.Error);}}
+    static void Uninstall(string arch,bool quiet){try{ApplyRegistrations(arch,new HashSet<int>());var p=new Process();p.StartInfo=new ProcessStartInfo("msiexec.exe","/x "+Product(arch)+(quiet?" /qn":" /passive")+" /norestart"){UseShellExecute=true};p.Start();p.WaitForExit();if(p.ExitCode!=0&&p.ExitCode!=1605&&p.ExitCode!=3010&&!quiet)MessageBox.Show("WordX 4 uninstall returned error "+p.ExitCode+".","WordX 4",MessageBoxButtons.OK,MessageBoxIcon.Error);}catch(Exception ex){if(!quiet)MessageBox.Show("WordX 4 could not be uninstalled.\r\n\r\n"+ex.Message,"WordX 4",MessageBoxButtons.OK,MessageBoxIcon.Error);}}
     /// <summary>
     /// Selected versions get the add-in key in this architecture's registry view; all others lose
     /// it, and a missing key is ignored.
