@@ -38,7 +38,8 @@ Partial Friend NotInheritable Class DocumentStructureBuilder
         Dim heading As Word.Paragraph = context.WordDocument.Paragraphs(1)
         Dim tocParagraph As Word.Range = context.WordDocument.Paragraphs(2).Range
 
-        Dim tableOfContentsRange As Word.Range = tocParagraph
+        ' A range of its own, so collapsing it leaves tocParagraph whole for the font clearing.
+        Dim tableOfContentsRange As Word.Range = context.WordDocument.Paragraphs(2).Range
         tableOfContentsRange.Collapse(Word.WdCollapseDirection.wdCollapseStart)
         context.WordDocument.TablesOfContents.Add(tableOfContentsRange)
 

@@ -664,6 +664,10 @@ Partial Public Class frmTaskPaneWordX2
             Catch ex As Exception
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                 MsgBox(ex.Message)
+                ' A map cleared only in part is not reported as cleared.
+                THE_FORM.Close()
+                THE_FORM.Dispose()
+                Exit Sub
             End Try
 
             ' Collapse to one level
@@ -702,6 +706,9 @@ Partial Public Class frmTaskPaneWordX2
         ' Show dialog as calling Form must be parented!
         If THE_FORM2.ShowDialog() = System.Windows.Forms.DialogResult.Yes Then
             ' Clicking YES simply closes the Message. [Button set to invisible in form.]
+            THE_FORM2.Close()
+            THE_FORM2.Dispose()
+        Else
             THE_FORM2.Close()
             THE_FORM2.Dispose()
         End If

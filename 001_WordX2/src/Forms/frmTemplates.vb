@@ -12,10 +12,11 @@ Public Class frmTemplates
         ' Add any initialization after the InitializeComponent() call.
         refresh_Treeview()
         Try
-            ' An empty template folder makes Nodes(0) throw, so the registry read below is skipped
-            ' and the checkbox keeps its designer default of checked.
-            sn_SelectedNode = TreeView1.Nodes(0)
-            TreeView1.SelectedNode = sn_SelectedNode
+            ' With an empty template folder no node is selected; the stored setting is still read.
+            If TreeView1.Nodes.Count > 0 Then
+                sn_SelectedNode = TreeView1.Nodes(0)
+                TreeView1.SelectedNode = sn_SelectedNode
+            End If
             ' Changing CheckState here raises CheckedChanged, which writes the same value back to
             ' the registry.
             If bUseDefaultWordStyles = True Then
@@ -151,10 +152,12 @@ Public Class frmTemplates
                 Catch ex As Exception
                     MsgBox(ex.Message)
                     ' A failed copy leaves the tree as it was.
+                    OFD.Dispose()
                     Exit Sub
                 End Try
 
                 refresh_Treeview()
+                OFD.Dispose()
             Else
                 'Cancel
                 OFD.Dispose()
@@ -187,7 +190,9 @@ Public Class frmTemplates
             filename = TreeView1.SelectedNode.Tag.ToString
 
             Try
-                Process.Start(filename)
+                ' The shell's default action for a template makes a new document from it; Open
+                ' opens the template itself for editing.
+                Process.Start(New ProcessStartInfo(filename) With {.Verb = "open"})
             Catch ex As Exception
                 MsgBox(ex.Message)
                 Exit Sub

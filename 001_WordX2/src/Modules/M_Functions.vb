@@ -44,30 +44,35 @@ Module M_Functions
         Dim stlSb As StringBuilder = New StringBuilder()
         ' Starts a separate Word instance so the template can be read.
         Dim AppWord As New Microsoft.Office.Interop.Word.Application
-        Dim Wdocs As Word.Documents = AppWord.Documents
-        Dim doc As Word.Document
-        doc = Wdocs.Add(Variables.SCurrentWordTemplate.ToString)
+        ' Word is quit and released in the Finally, also when the template cannot be opened or
+        ' its styles cannot be read.
+        Try
+            Dim Wdocs As Word.Documents = AppWord.Documents
+            Dim doc As Word.Document
+            doc = Wdocs.Add(Variables.SCurrentWordTemplate.ToString)
 
-        For Each stl As Word.Style In doc.Styles
+            For Each stl As Word.Style In doc.Styles
 
-            If stl.Type = Word.WdStyleType.wdStyleTypeCharacter _
-                                         Or stl.Type = Word.WdStyleType.wdStyleTypeLinked _
-                                         Or stl.Type = Word.WdStyleType.wdStyleTypeList _
-                                         Or stl.Type = Word.WdStyleType.wdStyleTypeParagraph _
-                                         Then
+                If stl.Type = Word.WdStyleType.wdStyleTypeCharacter _
+                                             Or stl.Type = Word.WdStyleType.wdStyleTypeLinked _
+                                             Or stl.Type = Word.WdStyleType.wdStyleTypeList _
+                                             Or stl.Type = Word.WdStyleType.wdStyleTypeParagraph _
+                                             Then
 
-                ' Each name is followed by a comma, so the result ends with one, e.g.
-                ' "Normal,Heading 1,"; no matching styles gives an empty string.
-                stlSb.Append(stl.NameLocal.ToString() + ",")
-            End If
+                    ' Each name is followed by a comma, so the result ends with one, e.g.
+                    ' "Normal,Heading 1,"; no matching styles gives an empty string.
+                    stlSb.Append(stl.NameLocal.ToString() + ",")
+                End If
 
 
-        Next
-        ' The document made from the template is discarded unsaved, then Word is quit before its
-        ' COM object is released.
-        doc.Close(Word.WdSaveOptions.wdDoNotSaveChanges)
-        AppWord.Quit()
-        Marshal.ReleaseComObject(AppWord)
+            Next
+            ' The document made from the template is discarded unsaved, then Word is quit before its
+            ' COM object is released.
+            doc.Close(Word.WdSaveOptions.wdDoNotSaveChanges)
+        Finally
+            AppWord.Quit()
+            Marshal.ReleaseComObject(AppWord)
+        End Try
 
         Return stlSb.ToString
     End Function
@@ -77,22 +82,27 @@ Module M_Functions
 
         Dim stlSb As StringBuilder = New StringBuilder()
         Dim AppWord As New Microsoft.Office.Interop.Word.Application
-        Dim Wdocs As Word.Documents = AppWord.Documents
-        Dim doc As Word.Document
-        doc = Wdocs.Add(Variables.SCurrentWordTemplate.ToString)
+        ' Word is quit and released in the Finally, also when the template cannot be opened or
+        ' its styles cannot be read.
+        Try
+            Dim Wdocs As Word.Documents = AppWord.Documents
+            Dim doc As Word.Document
+            doc = Wdocs.Add(Variables.SCurrentWordTemplate.ToString)
 
-        For Each stl As Word.Style In doc.Styles
+            For Each stl As Word.Style In doc.Styles
 
-            If stl.Type = Word.WdStyleType.wdStyleTypeTable Then
-                ' Same comma-terminated format as f_StringBuilderStyle, holding table styles only.
-                stlSb.Append(stl.NameLocal.ToString() + ",")
-            End If
+                If stl.Type = Word.WdStyleType.wdStyleTypeTable Then
+                    ' Same comma-terminated format as f_StringBuilderStyle, holding table styles only.
+                    stlSb.Append(stl.NameLocal.ToString() + ",")
+                End If
 
 
-        Next
-        doc.Close(Word.WdSaveOptions.wdDoNotSaveChanges)
-        AppWord.Quit()
-        Marshal.ReleaseComObject(AppWord)
+            Next
+            doc.Close(Word.WdSaveOptions.wdDoNotSaveChanges)
+        Finally
+            AppWord.Quit()
+            Marshal.ReleaseComObject(AppWord)
+        End Try
 
         Return stlSb.ToString
     End Function

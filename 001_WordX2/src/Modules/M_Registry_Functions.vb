@@ -48,9 +48,10 @@ Module M_Registry_Functions
             If Not wx2Key Is Nothing Then
                 ' When the value is missing, GetValue returns "" and CDate throws, so the Catch
                 ' returns the current UTC time. The same happens for text CDate cannot parse in
-                ' the current culture.
-                dDate = CDate(wx2Key.GetValue("DateLastUpdateChecked", ""))
+                ' the current culture. The key is closed before the value is parsed.
+                Dim storedDate As Object = wx2Key.GetValue("DateLastUpdateChecked", "")
                 wx2Key.Close()
+                dDate = CDate(storedDate)
             End If
         Catch ex As Exception
             ' Any read or parse failure gives the current UTC time, the same as a missing value.
@@ -462,6 +463,7 @@ Module M_Registry_Functions
             If wx2Key.GetValue("wx2UseDefaultWordStyles") Is Nothing Then
                 wx2Key.SetValue("wx2UseDefaultWordStyles", CInt(1), RegistryValueKind.DWord)
             End If
+            wx2Key.Close()
         End If
     End Sub
 
