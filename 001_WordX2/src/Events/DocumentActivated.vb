@@ -9,7 +9,7 @@ Module DocumentActivated
     Friend Sub DocumentActivatedEventInit()
         Try
             Dim fEventFlags As Integer
-            fEventFlags = 128
+            fEventFlags = MmEvent.mmEventDocumentActivated
             ' A registration failure is swallowed. The field stays Nothing, and
             ' DocumentActivatedEventDeInit skips it.
             _documentActivatedEvent = Connect.WordXMm.Events.AddDocumentEvent(fEventFlags, False, True, Nothing)

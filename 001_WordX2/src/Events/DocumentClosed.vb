@@ -11,7 +11,7 @@ Module DocumentClosed
 
         Try
             Dim fEventFlags As Integer
-            fEventFlags = 64
+            fEventFlags = MmEvent.mmEventDocumentClosed
   
             ' A registration failure is swallowed. The field stays Nothing, and
             ' EventDocumentClosedDeInit then does nothing.

@@ -9,7 +9,7 @@ Module DocumentOpened
     Friend Sub EventDocumentOpenedInit()
         Try
             Dim fEventFlags As Integer
-            fEventFlags = 16
+            fEventFlags = MmEvent.mmEventDocumentOpened
             ' A registration failure is swallowed. The field stays Nothing, and
             ' EventDocumentOpenedDeInit then does nothing.
             _eventDocumentOpened = Connect.WordXMm.Events.AddDocumentEvent(fEventFlags, True, False, Nothing)

@@ -15,7 +15,7 @@ Module E_TopicModified
     Friend Sub EventTopicModifiedInit()
         Dim fEventFlags As Integer
         Try
-            fEventFlags = 4
+            fEventFlags = MmEvent.mmEventTopicModified
             ' A registration failure is swallowed. The field stays Nothing and
             ' EventTopicModifedDeInit then has nothing to disable.
             topicModifiedEvent = Connect.WordXMm.Events.AddDocumentEvent(fEventFlags, False, True, Nothing)

@@ -10,7 +10,7 @@ Module SelectionChanged
     Friend Sub TopicSelectionChangedEvenitInit()
         Try
             Dim fEventFlags As Integer
-            fEventFlags = 2048
+            fEventFlags = MmEvent.mmEventSelectionChanged
             ' A registration failure is swallowed. The field stays Nothing, and
             ' TopicSelectionChangedEventDeInit then does nothing.
             _eventTopicSelectionChanged = Connect.WordXMm.Events.AddDocumentEvent(fEventFlags, False, True, Nothing)

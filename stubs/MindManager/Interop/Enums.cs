@@ -1,5 +1,5 @@
 // Stand-in for the enums of MindManager's interop library (Mindjet.MindManager.Interop), with the values
-// the add-in uses. MmEvent's values are the flags its event modules pass as numbers.
+// the add-in uses. MmEvent's values are the flags its event modules register.
 namespace Mindjet.MindManager.Interop
 {
     public enum MmEvent
