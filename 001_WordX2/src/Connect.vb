@@ -140,7 +140,7 @@ Public Class Connect
             '                                E V E N T    M A N A G M E N T 
             '-------------------------------------------------------------------------------------------------------
 
-            Events.SelectionChanged.TopicSelectionChangedEvenitInit()
+            Events.SelectionChanged.TopicSelectionChangedEventInit()
             ' Each Init swallows its own exceptions. A failed registration leaves its event field
             ' Nothing, and the matching DeInit then does nothing.
             Events.DocumentClosed.EventDocumentClosedInit()
@@ -185,7 +185,7 @@ Public Class Connect
             '-------------------------------------------------------------------------------------------------------
             '                               D I S C O N N E C T   R I B B O N    
             '-------------------------------------------------------------------------------------------------------
-            WordXRibbonMenu.DeinitialiseKnaRibbon()
+            WordXRibbonMenu.DeinitialiseWx2Ribbon()
             '-------------------------------------------------------------------------------------------------------
             '   Events
             '-------------------------------------------------------------------------------------------------------

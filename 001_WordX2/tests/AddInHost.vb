@@ -53,7 +53,7 @@ Friend NotInheritable Class AddInHost
         Variables.SWordXMapMarkerGreen = App.Utilities.GetCustomIconSignature(Variables.ImageDirectory + "W_Green_32.png")
         Variables.SWordXMapMarkerRed = App.Utilities.GetCustomIconSignature(Variables.ImageDirectory + "W_Red_32.png")
         Variables.SWordXMapMarkerOrange = App.Utilities.GetCustomIconSignature(Variables.ImageDirectory + "W_Orange_32.png")
-        Events.SelectionChanged.TopicSelectionChangedEvenitInit()
+        Events.SelectionChanged.TopicSelectionChangedEventInit()
         Events.DocumentClosed.EventDocumentClosedInit()
         Events.DocumentActivated.DocumentActivatedEventInit()
         M_WordX2Main.s_WordXMenuIsInActive()
@@ -107,7 +107,7 @@ Friend NotInheritable Class AddInHost
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If _connected Then
-            WordXRibbonMenu.DeinitialiseKnaRibbon()
+            WordXRibbonMenu.DeinitialiseWx2Ribbon()
             Events.SelectionChanged.TopicSelectionChangedEventDeInit()
             Events.DocumentClosed.EventDocumentClosedDeInit()
             Events.DocumentActivated.DocumentActivatedEventDeInit()

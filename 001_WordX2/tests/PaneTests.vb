@@ -158,7 +158,7 @@ Public Class PaneTests
                 Assert.Equal(2, Assert.Throws(Of ComponentModel.Win32Exception)(Sub() command.RaiseClick()).NativeErrorCode)
             Next
             ' Loaded again after an unload that left the group on the Home tab: the group is reused.
-            WordXRibbonMenu.DeinitialiseKnaRibbon()
+            WordXRibbonMenu.DeinitialiseWx2Ribbon()
             WordXRibbonMenu.InitialiseWx2Ribbon()
             Assert.Same(WordXRibbonMenu.CtrlWordX, group.GroupControls.All.Last())
         End Using

@@ -17,7 +17,7 @@ Module E_TopicModified
         Try
             fEventFlags = MmEvent.mmEventTopicModified
             ' A registration failure is swallowed. The field stays Nothing and
-            ' EventTopicModifedDeInit then has nothing to disable.
+            ' EventTopicModifiedDeInit then has nothing to disable.
             topicModifiedEvent = Connect.WordXMm.Events.AddDocumentEvent(fEventFlags, False, True, Nothing)
         Catch ex As Exception
         End Try
@@ -44,7 +44,7 @@ Module E_TopicModified
         Return oTopic
     End Function
     '-----------------------------------------------------------------------------------    
-    Friend Sub EventTopicModifedDeInit()
+    Friend Sub EventTopicModifiedDeInit()
         p_DestroyEvent(topicModifiedEvent)
     End Sub
     ''' <summary>

@@ -7,7 +7,7 @@ Namespace Events
 Module SelectionChanged
     Private WithEvents _eventTopicSelectionChanged As Mindjet.MindManager.Interop.Event
 
-    Friend Sub TopicSelectionChangedEvenitInit()
+    Friend Sub TopicSelectionChangedEventInit()
         Try
             Dim fEventFlags As Integer
             fEventFlags = MmEvent.mmEventSelectionChanged

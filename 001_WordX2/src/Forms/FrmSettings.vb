@@ -354,19 +354,19 @@ Public Class FrmSettings
         cpReviewTable.MetroColor = cpReviewTable.SelectedColor
     End Sub
 
-    Private Sub cpSpreadsheetCommentFont_ColorSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cpSpreadsheetFont.ColorSelected
+    Private Sub cpSpreadsheetFont_ColorSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cpSpreadsheetFont.ColorSelected
         cpSpreadsheetFont.MetroColor = cpSpreadsheetFont.SelectedColor
     End Sub
 
-    Private Sub cpSpreadsheetCommentTitle_ColorSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cpSpreadsheetTitle.ColorSelected
+    Private Sub cpSpreadsheetTitle_ColorSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cpSpreadsheetTitle.ColorSelected
         cpSpreadsheetTitle.MetroColor = cpSpreadsheetTitle.SelectedColor
     End Sub
 
-    Private Sub cpSpreadsheetCommentBorder_ColorSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cpSpreadsheetBorder.ColorSelected
+    Private Sub cpSpreadsheetBorder_ColorSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cpSpreadsheetBorder.ColorSelected
         cpSpreadsheetBorder.MetroColor = cpSpreadsheetBorder.SelectedColor
     End Sub
 
-    Private Sub cpSpreadsheetCommentTable_ColorSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cpSpreadsheetTable.ColorSelected
+    Private Sub cpSpreadsheetTable_ColorSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cpSpreadsheetTable.ColorSelected
         cpSpreadsheetTable.MetroColor = cpSpreadsheetTable.SelectedColor
     End Sub
 

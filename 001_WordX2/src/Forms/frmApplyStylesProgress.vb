@@ -33,7 +33,7 @@ Public Class frmApplyStylesProgress
         _windowThread.Send(Sub(state) work(), Nothing)
     End Sub
 
-    Private Sub bgw_DoWOrk(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+    Private Sub bgw_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         ' Timing covers the whole run and is logged on both success and failure.
         Dim applyStylesStopwatch = Stopwatch.StartNew()
 
@@ -267,7 +267,7 @@ Public Class frmApplyStylesProgress
     ''' WorkerSupportsCancellation to True, so this branch always runs and the result always ends as
     ''' Cancel.
     ''' </summary>
-    Private Sub cancelAsyncButton_Click(sender As Object, e As EventArgs) Handles MyBase.FormClosing
+    Private Sub frmApplyStylesProgress_FormClosing(sender As Object, e As EventArgs) Handles MyBase.FormClosing
         If Me.BackgroundWorker1.WorkerSupportsCancellation Then
             Me.BackgroundWorker1.CancelAsync()
             DialogResult = DialogResult.Cancel

@@ -136,10 +136,10 @@ Public Class frmTemplates
             If OFD.ShowDialog = Windows.Forms.DialogResult.OK Then
                 sInsertFile = OFD.FileName
 
-                Dim soft_FI As FileInfo
-                soft_FI = New FileInfo(sInsertFile)
+                Dim oFileInfo As FileInfo
+                oFileInfo = New FileInfo(sInsertFile)
 
-                sFile = soft_FI.Name
+                sFile = oFileInfo.Name
 
                 Try
                     ' If the user cancels the overwrite prompt, DoNothing means no exception is

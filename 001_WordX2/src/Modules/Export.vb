@@ -138,12 +138,12 @@ Partial Module Export
         Dim effortUnit As Mindjet.MindManager.Interop.MmDurationUnit
 
         Try
-            Dim optionsEncounter = Exporting.TopicExportOptions.FromTopic(topic, True)
-            If optionsEncounter.HasWordStyle Then
-                wordToExportStyle = optionsEncounter.WordStyleName
-                wordToExportTableStyle = optionsEncounter.TableStyleName
-                wordToExportIndent = optionsEncounter.Indent
-                If optionsEncounter.IsExportEnabled Then
+            Dim exportOptions = Exporting.TopicExportOptions.FromTopic(topic, True)
+            If exportOptions.HasWordStyle Then
+                wordToExportStyle = exportOptions.WordStyleName
+                wordToExportTableStyle = exportOptions.TableStyleName
+                wordToExportIndent = exportOptions.Indent
+                If exportOptions.IsExportEnabled Then
                     _context.ProgressForm.ReportTopic(topic.Text)
                     Dim contentOptions = Exporting.TopicContentOptions.FromTopic(_context, topic)
                     If contentOptions.IncludeTaskInformation Then
@@ -161,8 +161,8 @@ Partial Module Export
                         End If
                     End If
                     Try
-                        If optionsEncounter.SkipTopicBody = False Then
-                            Dim shouldAddSection = optionsEncounter.StartsNewSection
+                        If exportOptions.SkipTopicBody = False Then
+                            Dim shouldAddSection = exportOptions.StartsNewSection
                             If shouldAddSection Then
                                 ' The new section starts before the topic text, so the text opens
                                 ' the new section.

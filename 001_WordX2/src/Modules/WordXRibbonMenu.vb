@@ -183,7 +183,7 @@ Module WordXRibbonMenu
 
     '================================================================================================================
 
-    Public Sub DeinitialiseKnaRibbon()
+    Public Sub DeinitialiseWx2Ribbon()
 
         ' Each wrapper is released and its field cleared, so the add-in holds none of the host's
         ' ribbon objects after unload.
