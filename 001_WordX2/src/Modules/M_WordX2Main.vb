@@ -6,7 +6,7 @@ Imports WordX2.Configuration
 Imports WordX2.Forms
 Imports WordX2.Templates
 Imports WordX2.Modules.M_Functions
-Imports WordX2.MTaskPaneWordX2
+Imports WordX2.Modules.MTaskPaneWordX2
 
 Namespace Modules
     Friend Module M_WordX2Main
