@@ -162,8 +162,7 @@ Partial Module Export
                     End If
                     Try
                         If exportOptions.SkipTopicBody = False Then
-                            Dim shouldAddSection = exportOptions.StartsNewSection
-                            If shouldAddSection Then
+                            If exportOptions.StartsNewSection Then
                                 ' The new section starts before the topic text, so the text opens
                                 ' the new section.
                                 _context.WordDocument.Sections.Add()

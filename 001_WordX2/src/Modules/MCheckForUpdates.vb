@@ -86,17 +86,15 @@ Module MCheckForUpdates
         fPath = Assembly.GetExecutingAssembly().Location
 
         fInfo = FileVersionInfo.GetVersionInfo(fPath)
-        Dim v = fInfo.FileMajorPart.ToString & "." & fInfo.FileMinorPart.ToString
-        Return v
+        Return fInfo.FileMajorPart.ToString & "." & fInfo.FileMinorPart.ToString
     End Function
     Public Function CheckUpdates() As Boolean
 
         ' Does internet exist...?
-        Dim b_HasInternet As Boolean = True
         Dim cs_UpdateSite As String = M_Registry_Functions.GetRegistryKeyStringSetting("wx2UpdateSite")
         Dim cs_URLToVersionTxtFile As String = cs_UpdateSite + "/addin_updates/WX2." + Version() + ".txt"
         ' If the site itself does not answer, this counts as no update rather than an error.
-        If UrlIsValid(cs_UpdateSite) = b_HasInternet Then
+        If UrlIsValid(cs_UpdateSite) Then
             ' A reachable version file named after this version means no update; a missing one
             ' means an update exists.
             If UrlIsValid(cs_URLToVersionTxtFile) Then

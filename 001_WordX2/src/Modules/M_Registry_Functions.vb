@@ -353,20 +353,20 @@ Module M_Registry_Functions
             ' numeric helpers.
             If wx2Key.GetValue("wx2PrefixBold") Is Nothing Then
                 ' DWord 1 is ON under the 0/1 convention that GetRegistryKeyBooleanSetting reads.
-                wx2Key.SetValue("wx2PrefixBold", CInt(1), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2PrefixBold", 1, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2PrefixUnderline") Is Nothing Then
-                wx2Key.SetValue("wx2PrefixUnderline", CInt(1), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2PrefixUnderline", 1, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2PrefixFontSize") Is Nothing Then
-                wx2Key.SetValue("wx2PrefixFontSize", CInt(11), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2PrefixFontSize", 11, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2TableFontSize") Is Nothing Then
                 ' This matches the fallback of 10 in GetRegistryKeyNumericSetting.
-                wx2Key.SetValue("wx2TableFontSize", CInt(10), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2TableFontSize", 10, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("StyleTableSelect") Is Nothing Then
-                wx2Key.SetValue("StyleTableSelect", CInt(0), RegistryValueKind.DWord)
+                wx2Key.SetValue("StyleTableSelect", 0, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("StyleTopicSelect") Is Nothing Then
                 ' Stored as the string "0", not a DWord. The Boolean and numeric readers still
@@ -378,90 +378,90 @@ Module M_Registry_Functions
                 wx2Key.SetValue("wx2AttachmentsD", "0", RegistryValueKind.String)
             End If
             If wx2Key.GetValue("wx2CallOutD") Is Nothing Then
-                wx2Key.SetValue("wx2CallOutD", CInt(0), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2CallOutD", 0, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2ColumnHeadersD") Is Nothing Then
-                wx2Key.SetValue("wx2ColumnHeadersD", CInt(0), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2ColumnHeadersD", 0, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2CustomPropertiesD") Is Nothing Then
-                wx2Key.SetValue("wx2CustomPropertiesD", CInt(0), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2CustomPropertiesD", 0, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2DocumentTitle") Is Nothing Then
-                wx2Key.SetValue("wx2DocumentTitle", CInt(0), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2DocumentTitle", 0, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2DocumentTitleD") Is Nothing Then
-                wx2Key.SetValue("wx2DocumentTitleD", CInt(1), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2DocumentTitleD", 1, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2FloatingTopicAppendix") Is Nothing Then
-                wx2Key.SetValue("wx2FloatingTopicAppendix", CInt(0), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2FloatingTopicAppendix", 0, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2FloatingTopicAppendixD") Is Nothing Then
                 ' Registry value names are case-insensitive, so this lowercase "d" writes the same
                 ' value that the check above looks for.
-                wx2Key.SetValue("wx2FloatingTopicAppendixd", CInt(0), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2FloatingTopicAppendixd", 0, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2HyperlinksD") Is Nothing Then
-                wx2Key.SetValue("wx2HyperlinksD", CInt(1), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2HyperlinksD", 1, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2ImageD") Is Nothing Then
-                wx2Key.SetValue("wx2ImageD", CInt(0), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2ImageD", 0, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2MapImage") Is Nothing Then
-                wx2Key.SetValue("wx2MapImage", CInt(0), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2MapImage", 0, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2MapImageD") Is Nothing Then
-                wx2Key.SetValue("wx2MapImageD", CInt(1), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2MapImageD", 1, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2MapStyleOverRide") Is Nothing Then
-                wx2Key.SetValue("wx2MapStyleOverRide", CInt(0), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2MapStyleOverRide", 0, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2MapStyleOverRideD") Is Nothing Then
-                wx2Key.SetValue("wx2MapStyleOverRideD", CInt(0), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2MapStyleOverRideD", 0, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2NotesD") Is Nothing Then
-                wx2Key.SetValue("wx2NotesD", CInt(1), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2NotesD", 1, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2RelationshipsD") Is Nothing Then
-                wx2Key.SetValue("wx2RelationshipsD", CInt(1), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2RelationshipsD", 1, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2ReviewCommentsD") Is Nothing Then
-                wx2Key.SetValue("wx2ReviewCommentsD", CInt(0), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2ReviewCommentsD", 0, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2RowHeadersD") Is Nothing Then
-                wx2Key.SetValue("wx2RowHeadersD", CInt(0), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2RowHeadersD", 0, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2ShowLicenceSplash") Is Nothing Then
-                wx2Key.SetValue("wx2ShowLicenceSplash", CInt(1), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2ShowLicenceSplash", 1, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2ShowMsgCenterScreen") Is Nothing Then
-                wx2Key.SetValue("wx2ShowMsgCenterScreen", CInt(0), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2ShowMsgCenterScreen", 0, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2ShowWordXIcons") Is Nothing Then
-                wx2Key.SetValue("wx2ShowWordXIcons", CInt(0), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2ShowWordXIcons", 0, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2SpreadsheetD") Is Nothing Then
-                wx2Key.SetValue("wx2SpreadsheetD", CInt(0), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2SpreadsheetD", 0, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2StandardIconsD") Is Nothing Then
-                wx2Key.SetValue("wx2StandardIconsD", CInt(1), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2StandardIconsD", 1, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2TableOfContents") Is Nothing Then
-                wx2Key.SetValue("wx2TableOfContents", CInt(0), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2TableOfContents", 0, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2TableOfContentsD") Is Nothing Then
-                wx2Key.SetValue("wx2TableOfContentsD", CInt(0), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2TableOfContentsD", 0, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2TaskIconsD") Is Nothing Then
-                wx2Key.SetValue("wx2TaskIconsD", CInt(1), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2TaskIconsD", 1, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2TaskInformationD") Is Nothing Then
-                wx2Key.SetValue("wx2TaskInformationD", CInt(1), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2TaskInformationD", 1, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2UseDefaultOptions") Is Nothing Then
-                wx2Key.SetValue("wx2UseDefaultOptions", CInt(0), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2UseDefaultOptions", 0, RegistryValueKind.DWord)
             End If
             If wx2Key.GetValue("wx2UseDefaultWordStyles") Is Nothing Then
-                wx2Key.SetValue("wx2UseDefaultWordStyles", CInt(1), RegistryValueKind.DWord)
+                wx2Key.SetValue("wx2UseDefaultWordStyles", 1, RegistryValueKind.DWord)
             End If
             wx2Key.Close()
         End If

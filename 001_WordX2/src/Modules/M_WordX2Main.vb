@@ -35,7 +35,7 @@ Namespace Modules
                 Dim previousSuppressState As Boolean = FrmTaskPaneWordX2.SynchronisingTree
                 FrmTaskPaneWordX2.SynchronisingTree = True
                 Try
-                    FrmTaskPaneWordX2.nud_Indent.Value = CDec(0)
+                    FrmTaskPaneWordX2.nud_Indent.Value = 0
                     FrmTaskPaneWordX2.cbo_SelectStyle.Text = "Set Topic Style"
                     FrmTaskPaneWordX2.cbo_SetTableStyle.Text = "Set Table Style"
                 Finally
@@ -254,7 +254,7 @@ Namespace Modules
 
                     FrmTaskPaneWordX2.cbo_SelectStyle.Text = "Set Topic Style"
                     FrmTaskPaneWordX2.cbo_SetTableStyle.Text = "Set Table Style"
-                    FrmTaskPaneWordX2.nud_Indent.Value = CDec(0)
+                    FrmTaskPaneWordX2.nud_Indent.Value = 0
                     FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(0).Enabled = False
                     FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(0).CheckState = Windows.Forms.CheckState.Unchecked
                     FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(1).Enabled = False
@@ -358,7 +358,7 @@ Namespace Modules
                 FrmTaskPaneWordX2.nud_Indent.Enabled = False
                 FrmTaskPaneWordX2.cbo_SelectStyle.Text = "Set Topic Style"
                 FrmTaskPaneWordX2.cbo_SetTableStyle.Text = "Set Table Style"
-                FrmTaskPaneWordX2.nud_Indent.Value = CDec(0)
+                FrmTaskPaneWordX2.nud_Indent.Value = 0
                 FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(0).Enabled = False
                 FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(0).CheckState = Windows.Forms.CheckState.Unchecked
                 FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(1).Enabled = False
