@@ -3,7 +3,7 @@ Imports WordX2.Forms
 Imports WordX2.Modules
 
 ''' <summary>
-''' A12: the add-in's message box opens at the host window's top-right corner, top-left for a
+''' The add-in's message box opens at the host window's top-right corner, top-left for a
 ''' left-handed host, or centred when "centre forms" is set.
 ''' </summary>
 Public Class MessageBoxTests

@@ -1,7 +1,7 @@
 Imports WordX2.Configuration
 Imports WordX2.Forms
 
-''' <summary>A9: the settings dialog the pane's Options button opens.</summary>
+''' <summary>The settings dialog the pane's Options button opens.</summary>
 Public Class SettingsTests
 
     <Fact>

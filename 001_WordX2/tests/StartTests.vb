@@ -3,7 +3,7 @@ Imports Microsoft.Win32
 Imports WordX2.Modules
 
 ''' <summary>
-''' A1: start and licence. The licence check stays in force: without a valid key the add-in shows
+''' Start and licence. The licence check stays in force: without a valid key the add-in shows
 ''' the splash and sets up nothing behind the check.
 ''' </summary>
 Public Class StartTests

@@ -3,7 +3,7 @@ Imports WinApp = System.Windows.Forms.Application
 Imports WordX2.Forms
 Imports WordX2.Modules
 
-''' <summary>A4: the templates dialog and applying a template with its progress form.</summary>
+''' <summary>The templates dialog and applying a template with its progress form.</summary>
 Public Class TemplatesTests
 
     Private Shared Function Names(dialog As frmTemplates) As String()

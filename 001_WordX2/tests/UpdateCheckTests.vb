@@ -4,7 +4,7 @@ Imports System.Threading
 Imports WordX2.Modules
 
 ''' <summary>
-''' A11: the update check against the stand-in update site (stubs/update-site) on 127.0.0.1,
+''' The update check against the stand-in update site (stubs/update-site) on 127.0.0.1,
 ''' served by python3's http.server, whose request log tells whether the site was asked.
 ''' </summary>
 Public Class UpdateCheckTests

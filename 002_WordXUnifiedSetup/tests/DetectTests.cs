@@ -9,7 +9,7 @@ using System.Windows.Forms;
 using Xunit;
 
 namespace WordXUnifiedSetup.Tests {
-  // S1: the setup finds MindManager through its type library key and lists it.
+  // The setup finds MindManager through its type library key and lists it.
   public class DetectTests : IDisposable {
     const string TypeLib = @"SOFTWARE\Classes\TypeLib\{1E1D4AF9-6640-49C1-A33B-8CE8B47C9785}";
     readonly string dir = Path.Combine(Path.GetTempPath(), "wx-detect-" + Guid.NewGuid().ToString("N"));

@@ -10,7 +10,7 @@ using Xunit;
 [assembly: CollectionBehavior(DisableTestParallelization = true)]
 
 namespace WordXUnifiedSetup.Tests {
-  // S2 Install and S3 Uninstall, with the msiexec stand-in (stubs/msiexec) on PATH. Its ProgramFiles root is a
+  // Install and uninstall, with the msiexec stand-in (stubs/msiexec) on PATH. Its ProgramFiles root is a
   // temporary folder; registry and per-user files are the temporary ones build-and-test.sh gives the tests.
   public class InstallTests : IDisposable {
     const string X86 = "{AFBD703D-B3F0-4A1B-8DA9-9FDD776686D5}";
