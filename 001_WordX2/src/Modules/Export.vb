@@ -241,7 +241,7 @@ Partial Module Export
 
             ' This paragraph is added even when no icon is exported, so every topic with this call
             ' leaves an empty paragraph.
-            Dim iconpExportParagraph = _context.WordDocument.Paragraphs.Add  '  Create ANOTHER paragraph Object for the icon table (add a manual line break after the above iHyperLinkParagraph = range code)
+            Dim iconParagraph = _context.WordDocument.Paragraphs.Add  '  Create ANOTHER paragraph Object for the icon table (add a manual line break after the above iHyperLinkParagraph = range code)
             Dim ncElements As Integer = 0
             Dim nuiElements As Integer = 0
 
@@ -275,7 +275,7 @@ Partial Module Export
 
                 If nIconInstances > 0 Then
                     Dim tableIcons As Microsoft.Office.Interop.Word.Table  'declare a table object to hold the icons for the topic we are exporting
-                    tableIcons = _context.WordDocument.Tables.Add(iconpExportParagraph.Range, 1, nIconInstances)
+                    tableIcons = _context.WordDocument.Tables.Add(iconParagraph.Range, 1, nIconInstances)
                     Dim iColumnCounter As Integer = 1
                     Dim shp As Microsoft.Office.Interop.Word.InlineShape
 
