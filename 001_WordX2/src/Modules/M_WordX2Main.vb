@@ -243,65 +243,10 @@ Namespace Modules
                         FrmTaskPaneWordX2.btn_Templates.Enabled = True
                     End If
                 Else 'No Map is selected
-                    ' btn_Templates is not touched in this branch, so it keeps whatever state it
-                    ' had before.
-                    FrmTaskPaneWordX2.btnClearMap.Enabled = False
-                    FrmTaskPaneWordX2.btnClearTopic.Enabled = False
-                    FrmTaskPaneWordX2.btn_Icons.Enabled = False
-                    FrmTaskPaneWordX2.cbo_SelectStyle.Enabled = False
-                    FrmTaskPaneWordX2.cbo_SetTableStyle.Enabled = False
-                    FrmTaskPaneWordX2.nud_Indent.Enabled = False
-
-                    FrmTaskPaneWordX2.cbo_SelectStyle.Text = "Set Topic Style"
-                    FrmTaskPaneWordX2.cbo_SetTableStyle.Text = "Set Table Style"
-                    FrmTaskPaneWordX2.nud_Indent.Value = 0
-                    FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(0).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(0).CheckState = Windows.Forms.CheckState.Unchecked
-                    FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(1).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(1).CheckState = Windows.Forms.CheckState.Unchecked
-                    FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(2).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(2).CheckState = Windows.Forms.CheckState.Unchecked
-                    FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(3).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(3).CheckState = Windows.Forms.CheckState.Unchecked
-                    FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(4).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(0).Nodes(4).CheckState = Windows.Forms.CheckState.Unchecked
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(0).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(0).CheckState = Windows.Forms.CheckState.Unchecked
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(1).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(1).CheckState = Windows.Forms.CheckState.Unchecked
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(2).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(2).CheckState = Windows.Forms.CheckState.Unchecked
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(3).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(3).CheckState = Windows.Forms.CheckState.Unchecked
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(4).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(4).CheckState = Windows.Forms.CheckState.Unchecked
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(5).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(5).CheckState = Windows.Forms.CheckState.Unchecked
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(6).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(6).CheckState = Windows.Forms.CheckState.Unchecked
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(7).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(7).CheckState = Windows.Forms.CheckState.Unchecked
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(8).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(8).CheckState = Windows.Forms.CheckState.Unchecked
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(9).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(9).CheckState = Windows.Forms.CheckState.Unchecked
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(10).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(10).CheckState = Windows.Forms.CheckState.Unchecked
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(11).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(11).CheckState = Windows.Forms.CheckState.Unchecked
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(12).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(12).CheckState = Windows.Forms.CheckState.Unchecked
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(13).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(13).CheckState = Windows.Forms.CheckState.Unchecked
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(14).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(14).CheckState = Windows.Forms.CheckState.Unchecked
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(15).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(1).Nodes(15).CheckState = Windows.Forms.CheckState.Unchecked
-                    ' The defaults group is disabled here. It is re-enabled only through
-                    ' sub_UpdateTreeviewDefaults in the two WordX branches.
-                    FrmTaskPaneWordX2.tvWordX.Nodes(2).Enabled = False
-                    FrmTaskPaneWordX2.tvWordX.Nodes(2).CheckState = Windows.Forms.CheckState.Unchecked
-                    FrmTaskPaneWordX2.btn_Export.Enabled = False
+                    ' The same reset as when the menu is made inactive. btn_Templates is not touched,
+                    ' so it keeps whatever state it had before; the defaults group is re-enabled only
+                    ' through sub_UpdateTreeviewDefaults in the two WordX branches.
+                    s_WordXMenuIsInActive()
                 End If
             Finally
                 FrmTaskPaneWordX2.SynchronisingTree = previousSuppressState
@@ -342,9 +287,9 @@ Namespace Modules
         End Sub
 
         ''' <summary>
-        ''' This performs the same reset as the no-map branch of sub_checkWordXDocument, also with
-        ''' SynchronisingTree raised, so the reset writes nothing back onto the topics, the central
-        ''' topic or the default options.
+        ''' Resets the pane to its inactive state; the no-map branch of sub_checkWordXDocument runs
+        ''' it too. SynchronisingTree is raised, so the reset writes nothing back onto the topics, the
+        ''' central topic or the default options.
         ''' </summary>
         Sub s_WordXMenuIsInActive()
             Dim previousSuppressState As Boolean = FrmTaskPaneWordX2.SynchronisingTree
