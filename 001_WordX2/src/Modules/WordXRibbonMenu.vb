@@ -42,7 +42,7 @@ Module WordXRibbonMenu
         If ribbonHomeTab IsNot Nothing Then
             ' Checks for the group URI "uriWordX2" so that running initialisation again does not
             ' add a second group, but puts the new button into the one there.
-            Dim Exists As Boolean = ribbonHomeTab.Groups().Cast(Of RibbonGroup)().Any(Function(t_RibbonGroup) _
+            Dim existingGroup As RibbonGroup = ribbonHomeTab.Groups().Cast(Of RibbonGroup)().FirstOrDefault(Function(t_RibbonGroup) _
                                            t_RibbonGroup.Uri = "uriWordX2")
 
             Dim NewIndex As Integer = 0
@@ -51,12 +51,11 @@ Module WordXRibbonMenu
             NewIndex = Connect.WordXMm.Ribbon.Tabs.FindRibbonTabByUri _
                 ("http://www.mindjet.com/MindManager/Ribbon/2007/HomeTab").Groups.Count
 
-            If Not Exists Then
+            If existingGroup Is Nothing Then
                 _wXSupportRibbonGroup = ribbonHomeTab.Groups.Add _
                     (NewIndex, "WordX 4", "uriWordX2", "")
             Else
-                _wXSupportRibbonGroup = ribbonHomeTab.Groups().Cast(Of RibbonGroup)().First(Function(t_RibbonGroup) _
-                                           t_RibbonGroup.Uri = "uriWordX2")
+                _wXSupportRibbonGroup = existingGroup
             End If
 
             '   Create a command and insert it into the new ribbon group
